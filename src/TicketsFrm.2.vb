@@ -1,0 +1,294 @@
+Imports System.IO
+Partial Public Class TicketsFrm
+    Inherits System.Windows.Forms.Form
+
+    Dim ClubbedTicketParameters As ArrayList
+    Dim ClubbedTicketParametersQR As String
+    Public TicketNo As String
+    Public QRTicketNo As String
+    Public cmbRide, lblRideValue, txtTickets, txtTotal As String
+    Dim CashSale As Boolean
+    Dim Voucher As String
+    Dim VoucherExpirable As String
+    Dim VoucherRemarks As String
+    Dim LastItemType As Object
+
+    Private Sub tmrDBWrite_Tick(sender As Object, e As EventArgs) Handles tmrDBWrite.Tick
+        Dim dbexpiry As Date
+        ClubbedTicketParameters.Clear()
+        ClubbedTicketParametersQR = ""
+        'Normal Card RFID Write/Update
+        If SplashFrm.RFIDWRITESTATUS = 1 And CashSale = False Then
+            tmrDBWrite.Stop()
+            PopupFrm.Close()
+            SplashFrm.RFIDWRITESTATUS = 0
+            dbexpiry = CoreFunctions.CorrectedNow.AddMonths(SplashFrm.CardExpiryMonths)
+            SplashFrm.RFIDID = ""
+            SplashFrm.RFIDBLOCKDATA = ""
+            Dim TicketsSold As Integer = 0
+            Dim TotalTickets As Integer = 0
+            Dim WriteAllTextifCASH As String = "CARD"
+            File.WriteAllText(Application.StartupPath.ToString + "\LastPrint.txt", WriteAllTextifCASH & Environment.NewLine)
+            For Each row As DataGridViewRow In GVCurrentSales.Rows
+                cmbRide = row.Cells(0).Value.ToString
+                lblRideValue = row.Cells(1).Value.ToString
+                txtTickets = row.Cells(2).Value.ToString
+                TotalTickets = TotalTickets + (txtTickets)
+                txtTotal = row.Cells(3).Value.ToString
+                Dim Remarks As String = "Tickets Sold-" & cmbRide.ToString
+                If VoucherValid = 1 Then
+                    Remarks = "Tickets Sold-" & cmbRide.ToString & "-Voucher Discount"
+                End If
+                DisableAllButtons()
+                SplashFrm.NFCPause = True
+
+                Dim Tickets = 0
+                For t = 1 To CInt(txtTickets)
+                    TicketNo = t.ToString
+
+                    Dim NormalWriteUpdateQuery As String =
+                        "update tbl_Card set dbActualCost = (dbActualCost - " & lblRideValue.ToString & "), dbBonusCost = '" & txtNewBonus.Text & "', dbExpiry = '" & dbexpiry.ToString("yyyyMMdd") & "', dbAvatar = dbAvatar, dbCardCategory = 'Game', dbTimeStart = '00:00', dbTimeEnd = '00:00', dbActive = 'TRUE', dbPoints = dbPoints, dbSystemID = '" & SplashFrm.SystemID.ToString & "', dbIssued = 'TRUE', dbLastUpdated = getdate() where dbRFID = '" & txtRFIDID.Text & "'; Insert into tbl_LogsCard (dbRFID, dbName, dbSerial, dbCardCategory, dbCardLocation, dbGameCategory, dbActualCost, dbBonusCost, dbExpiry, dbAvatar, dbTimeStart, dbTimeEnd, dbActive, dbPoints, dbSystemID, dbIssued, dbRemarks, dbValue, dbPOSID) " _
+                        & " ((select dbRFID, dbName, dbSerial, dbCardCategory, dbCardLocation, dbGameCategory, dbActualCost, dbBonusCost, dbExpiry, dbAvatar, dbTimeStart, dbTimeEnd, dbActive, dbPoints, dbSystemID, dbIssued, '" & Remarks & "', '" & lblRideValue.ToString & "', '" & SplashFrm.POSID & "' from tbl_Card with(nolock) where dbRFID = '" & txtRFIDID.Text & "'));" _
+                        & "delete from tbl_Cardtranstemp where dbRFID = '" & txtRFIDID.Text & "';" _
+                        & "insert into tbl_LogsDeviceTrans (dbDateTime, dbDeviceID, dbRFID, dbRemarks, dbTransaction, dbAmount, dbType) values(getdate(), '" & cmbRide.ToString & "', '" & txtRFIDID.Text & "','Normal Play','1','" & lblRideValue.ToString & "', 'TICKET');"
+                    If VoucherValid = 1 Then
+                        If VoucherExpirable = "TRUE" Then
+                            NormalWriteUpdateQuery = NormalWriteUpdateQuery + "update tbl_VoucherBonus set dbExpired = getdate() where dbVoucher = '" & Voucher & "';" & "insert into tbl_LogsVoucherBonus (dbPOSID, dbVoucher, dbAmountPercentage, dbBonusPercentage, dbDate, dbExpirable, dbExpired, dbExpiry, dbUsageRemarks, dbRemarks, dbAmount, dbBonus) values ('" & SplashFrm.POSID & "', (select dbVoucher from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbAmountPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbBonusPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbDate from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbExpirable from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select  dbExpired from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select  dbExpiry from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'),'" & VoucherRemarks & "-" & "Tickets Sold" & "-" & "1" & "-" & cmbRide.ToString & "-" & txtRFIDID.Text & "', 'Voucher Used', '" & lblRideValue.ToString & "', '" & "0" & "');"
+                        Else
+                            NormalWriteUpdateQuery = NormalWriteUpdateQuery + "insert into tbl_LogsVoucherBonus (dbPOSID, dbVoucher, dbAmountPercentage, dbBonusPercentage, dbDate, dbExpirable, dbExpired, dbExpiry, dbUsageRemarks, dbRemarks, dbAmount, dbBonus) values ('" & SplashFrm.POSID & "', (select dbVoucher from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbAmountPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbBonusPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbDate from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbExpirable from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select  dbExpired from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select  dbExpiry from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'),'" & VoucherRemarks & "-" & "Tickets Sold" & "-" & "1" & "-" & cmbRide.ToString & "-" & txtRFIDID.Text & "', 'Voucher Used', '" & lblRideValue.ToString & "', '" & "0" & "');"
+                        End If
+                    End If
+                    NormalWriteUpdateQuery = NormalWriteUpdateQuery + "insert into tbl_LogsGameTicketTrans (dbDateTime, dbTicketName, dbRFID, dbRemarks, dbTransaction, dbAmount) values(getdate(), '" & cmbRide.ToString & "', '" & txtRFIDID.Text & "','Normal Play','1','" & lblRideValue.ToString & "');select CAST(scope_identity() AS int);"
+                    Dim LastTicketID As String
+                    LastTicketID = CoreFunctions.ConfirmedQueryExecution_WithReturnValue(NormalWriteUpdateQuery)
+                    If LastTicketID <> "" Then
+                        Tickets = Tickets + 1
+                        TicketsSold = TicketsSold + 1
+                        QRTicketNo = TicketNo & "-" & LastTicketID
+                        TicketNo = TicketNo & "-" & Int(LastTicketID * Decimal.Divide(SplashFrm.BlanketCoverValue, 100)).ToString
+                        If SplashFrm.TicketClubbed = True Then
+                            ClubbedTicketParametersQR = ClubbedTicketParametersQR & QRTicketNo & "|"
+                        End If
+                        Dim PrintDocument_Normal As New System.Drawing.Printing.PrintDocument()
+                        Dim PaperSize_Normal As New System.Drawing.Printing.PaperSize("Custom Paper Size", 300, 405)
+                        PrintDocument_Normal.DefaultPageSettings.PaperSize = PaperSize_Normal
+                        AddHandler PrintDocument_Normal.PrintPage, AddressOf PrintDocument_CardSale_PrintPage
+                        If SplashFrm.TicketClubbed = False Then
+                            For PrintCopyCTR = 1 To SplashFrm.PrintCopies
+                                PrintDocument_Normal.Print()
+                            Next
+                        End If
+                    End If
+                Next
+                If SplashFrm.TicketClubbed = True Then
+                    Dim parameters() As String
+                    parameters = {cmbRide.ToString, lblRideValue.ToString, txtTickets.ToString, txtTotal.ToString}
+                    ClubbedTicketParameters.Add(parameters)
+                End If
+            Next
+            If SplashFrm.TicketClubbed = True And ClubbedTicketParameters.Count > 0 Then
+                Dim PrintDocument_NormalC As New System.Drawing.Printing.PrintDocument()
+                Dim PaperSize_NormalC As New System.Drawing.Printing.PaperSize("Custom Paper Size", 300, 465 + (ClubbedTicketParameters.Count * 15))
+                PrintDocument_NormalC.DefaultPageSettings.PaperSize = PaperSize_NormalC
+                AddHandler PrintDocument_NormalC.PrintPage, AddressOf PrintDocument_CardSale_PrintPage_CLUBBED
+                For PrintCopyCTR = 1 To SplashFrm.PrintCopies
+                    PrintDocument_NormalC.Print()
+                Next
+            End If
+            SplashFrm.NFCPause = False
+            SplashFrm.RFIDID = ""
+            SplashFrm.RFIDBLOCKDATA = ""
+            txtRFIDID.Text = ""
+            txtSerial.Text = ""
+            txtNewBalance.Text = "0"
+            MessageBox.Show(TicketsSold.ToString & "/" & TotalTickets.ToString & " Tickets Issued Successfully", "Information")
+            GVCurrentSales.Rows.Clear()
+            lblTotalAmount.Text = "Total: 0"
+            SplashFrm.RFIDID = ""
+            SplashFrm.RFIDBLOCKDATA = ""
+            txtRFIDID.Text = ""
+            txtSerial.Text = ""
+            txtTickets = "0"
+            txtNewBalance.Text = "0"
+            txtNewBonus.Text = "0"
+            SelectedItem = ""
+            SelectedItemCount = 0
+            txtAmount.Text = ""
+            txtCurrentBalance.Text = "0"
+            txtNewBonus.Text = "0"
+            SelectedItemPrice = "0"
+            GVCurrentSales.Rows.Clear()
+            DisableCardButtons()
+        ElseIf SplashFrm.RFIDWRITESTATUS = 2 And CashSale = False Then
+            tmrDBWrite.Stop()
+            PopupFrm.Close()
+            SplashFrm.RFIDWRITESTATUS = 0
+            MsgBox("ERROR Card CHANGED", vbExclamation, "Information")
+            'Cash Sale
+        ElseIf CashSale = True Then
+            tmrDBWrite.Stop()
+            PopupFrm.Close()
+            SplashFrm.RFIDWRITESTATUS = 0
+            dbexpiry = CoreFunctions.CorrectedNow.AddMonths(SplashFrm.CardExpiryMonths)
+            SplashFrm.RFIDID = ""
+            SplashFrm.RFIDBLOCKDATA = ""
+            Dim TicketsSold As Integer = 0
+            Dim TotalTickets As Integer = 0
+            Dim WriteAllTextifCASH As String = "CASH"
+
+            File.WriteAllText(Application.StartupPath.ToString + "\LastPrint.txt", WriteAllTextifCASH & Environment.NewLine)
+            For Each row As DataGridViewRow In GVCurrentSales.Rows
+                cmbRide = row.Cells(0).Value.ToString
+                lblRideValue = row.Cells(1).Value.ToString
+                txtTickets = row.Cells(2).Value.ToString
+                TotalTickets = TotalTickets + (txtTickets)
+                txtTotal = row.Cells(3).Value.ToString
+                Dim Remarks As String = "Tickets Sold-" & cmbRide.ToString
+                If VoucherValid = 1 Then
+                    Remarks = "Tickets Sold-" & cmbRide.ToString & "-Voucher Discount"
+                End If
+                DisableAllButtons()
+                SplashFrm.NFCPause = True
+
+                Dim Tickets = 0
+                For t = 1 To CInt(txtTickets)
+                    TicketNo = t.ToString
+
+                    Dim CashSaleInsertQuery As String = "Insert into tbl_LogsGameTicket (dbName, dbRemarks, dbValue, dbPOSID) " _
+                                                & " values ('" + cmbRide.ToString + "', '" + Remarks + "', '" + lblRideValue.ToString + "', '" & SplashFrm.POSID & "');" _
+                                                & " insert into tbl_TransPOS (dbPOSID, dbUserID, dbTillOpen, dbTransaction) values ('" & SplashFrm.POSID & "','" & SplashFrm.UserID & "','" & SplashFrm.TillOpen & "','" & lblRideValue.ToString & "');"
+                    CashSaleInsertQuery = CashSaleInsertQuery + "insert into tbl_LogsDeviceTrans (dbDateTime, dbDeviceID, dbRFID, dbRemarks, dbTransaction, dbAmount, dbType) values(getdate(), '" & cmbRide.ToString & "', '" & txtRFIDID.Text & "','Normal Play','1','" & lblRideValue.ToString & "', 'TICKET');"
+                    If VoucherValid = 1 Then
+                        If VoucherExpirable = "TRUE" Then
+                            CashSaleInsertQuery = CashSaleInsertQuery + "update tbl_VoucherBonus set dbExpired = getdate() where dbVoucher = '" & Voucher & "';" & "insert into tbl_LogsVoucherBonus (dbPOSID, dbVoucher, dbAmountPercentage, dbBonusPercentage, dbDate, dbExpirable, dbExpired, dbExpiry, dbUsageRemarks, dbRemarks, dbAmount, dbBonus) values ('" & SplashFrm.POSID & "', (select dbVoucher from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbAmountPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbBonusPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbDate from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbExpirable from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select  dbExpired from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select  dbExpiry from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'),'" & VoucherRemarks & "-" & "Tickets Sold" & "-" & "1" & "-" & cmbRide.ToString & "-" & txtRFIDID.Text & "', 'Voucher Used', '" & lblRideValue.ToString & "', '" & "0" & "');"
+                        Else
+                            CashSaleInsertQuery = CashSaleInsertQuery + "insert into tbl_LogsVoucherBonus (dbPOSID, dbVoucher, dbAmountPercentage, dbBonusPercentage, dbDate, dbExpirable, dbExpired, dbExpiry, dbUsageRemarks, dbRemarks, dbAmount, dbBonus) values ('" & SplashFrm.POSID & "', (select dbVoucher from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbAmountPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbBonusPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbDate from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbExpirable from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select  dbExpired from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select  dbExpiry from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'),'" & VoucherRemarks & "-" & "Tickets Sold" & "-" & "1" & "-" & cmbRide.ToString & "-" & txtRFIDID.Text & "', 'Voucher Used', '" & lblRideValue.ToString & "', '" & "0" & "');"
+                        End If
+                    End If
+                    CashSaleInsertQuery = CashSaleInsertQuery + "insert into tbl_LogsGameTicketTrans (dbDateTime, dbTicketName, dbRFID, dbRemarks, dbTransaction, dbAmount) values(getdate(), '" & cmbRide.ToString & "', '" & txtRFIDID.Text & "','Normal Play','1','" & lblRideValue.ToString & "');select CAST(scope_identity() AS int);"
+
+                    Dim LastTicketID As String
+                    LastTicketID = CoreFunctions.ConfirmedQueryExecution_WithReturnValue(CashSaleInsertQuery)
+                    If LastTicketID <> "" Then
+                        Tickets = Tickets + 1
+                        TicketsSold = TicketsSold + 1
+                        QRTicketNo = TicketNo & "-" & LastTicketID
+                        TicketNo = TicketNo & "-" & Int(LastTicketID * Decimal.Divide(SplashFrm.BlanketCoverValue, 100)).ToString
+                        If SplashFrm.TicketClubbed = True Then
+                            ClubbedTicketParametersQR = ClubbedTicketParametersQR & QRTicketNo & "|"
+                        End If
+                        Dim PrintDocument_Normal As New System.Drawing.Printing.PrintDocument()
+                        Dim PaperSize_Normal As New System.Drawing.Printing.PaperSize("Custom Paper Size", 300, 405)
+                        PrintDocument_Normal.DefaultPageSettings.PaperSize = PaperSize_Normal
+                        AddHandler PrintDocument_Normal.PrintPage, AddressOf PrintDocument_CashSale_PrintPage
+                        If SplashFrm.TicketClubbed = False Then
+                            For PrintCopyCTR = 1 To SplashFrm.PrintCopies
+                                PrintDocument_Normal.Print()
+                            Next
+                        End If
+
+                    End If
+
+                Next
+                If SplashFrm.TicketClubbed = True Then
+                    Dim parameters() As String
+                    parameters = {cmbRide.ToString, lblRideValue.ToString, txtTickets.ToString, txtTotal.ToString}
+                    ClubbedTicketParameters.Add(parameters)
+                End If
+            Next
+            If SplashFrm.TicketClubbed = True And ClubbedTicketParameters.Count > 0 Then
+                Dim PrintDocument_NormalC As New System.Drawing.Printing.PrintDocument()
+                Dim PaperSize_NormalC As New System.Drawing.Printing.PaperSize("Custom Paper Size", 300, 405 + (ClubbedTicketParameters.Count * 15))
+                PrintDocument_NormalC.DefaultPageSettings.PaperSize = PaperSize_NormalC
+                AddHandler PrintDocument_NormalC.PrintPage, AddressOf PrintDocument_CashSale_PrintPage_CLUBBED
+                For PrintCopyCTR = 1 To SplashFrm.PrintCopies
+                    PrintDocument_NormalC.Print()
+                Next
+            End If
+            SplashFrm.NFCPause = False
+            SplashFrm.RFIDID = ""
+            SplashFrm.RFIDBLOCKDATA = ""
+            txtRFIDID.Text = ""
+            txtSerial.Text = ""
+            txtNewBalance.Text = "0"
+            txtNewBonus.Text = "0"
+            MessageBox.Show(TicketsSold.ToString & "/" & TotalTickets.ToString & " Tickets Issued Successfully", "Information")
+            GVCurrentSales.Rows.Clear()
+            lblTotalAmount.Text = "Total: 0"
+            SplashFrm.RFIDID = ""
+            SplashFrm.RFIDBLOCKDATA = ""
+            txtRFIDID.Text = ""
+            txtSerial.Text = ""
+            txtTickets = "0"
+            txtNewBalance.Text = "0"
+            txtNewBonus.Text = "0"
+            SelectedItem = ""
+            SelectedItemCount = 0
+            txtAmount.Text = ""
+            txtCurrentBalance.Text = "0"
+            txtNewBonus.Text = "0"
+            SelectedItemPrice = "0"
+            GVCurrentSales.Rows.Clear()
+            DisableCardButtons()
+            CashSale = False
+        End If
+        If VoucherValid = 1 Then
+            VoucherValid = 0
+            GetItemsList(LastItemType)
+        End If
+        Voucher = ""
+        VoucherRemarks = ""
+        VoucherExpirable = ""
+        btnVoucher.BackColor = Color.Transparent
+        lblTransactions.Text = CoreFunctions.TotalPOSDayTransactions()
+    End Sub
+    Private Sub PrintDocument_CardSale_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+        Dim TextLine As String
+        Dim srIn As StreamReader
+        srIn = New StreamReader(Application.StartupPath & "\PrintHeader.txt")
+        TextLine = srIn.ReadToEnd()
+        srIn.Close()
+        Dim BodyX As Integer = 0
+        e.Graphics.DrawString(TextLine, New Font("Arial", 12), System.Drawing.Brushes.Black, 0, BodyX + 10)
+        e.Graphics.DrawString("Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd hh:mm"), New Font("Arial", 10), System.Drawing.Brushes.Black, 0, BodyX + 100)
+        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd hh:mm") & Environment.NewLine)
+
+        Dim DBDayOfYear As Integer = CoreFunctions.CorrectedNow.DayOfYear
+        Dim DBWeeksInYear_ As Integer
+        Dim DBWeeksInYear As Integer = 52
+        If Date.IsLeapYear(CoreFunctions.CorrectedNow.Year) = True Then
+            DBWeeksInYear_ = 365
+        Else
+            DBWeeksInYear_ = 366
+        End If
+        Dim DBWeek As Integer
+        DBWeek = DBDayOfYear / DBWeeksInYear_ * DBWeeksInYear
+        e.Graphics.DrawString("Code: " & Format(DBWeek, "#") & CoreFunctions.CorrectedNow.DayOfWeek.ToString("d") & SplashFrm.POSID & "-" & txtTickets.ToString & "-" & TicketNo.ToString, New Font("Arial", 10), System.Drawing.Brushes.Black, 0, BodyX + 115)
+        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Code: " & Format(DBWeek, "#") & CoreFunctions.CorrectedNow.DayOfWeek.ToString("d") & SplashFrm.POSID & "-" & txtTickets.ToString & "-" & TicketNo.ToString & Environment.NewLine)
+
+        e.Graphics.DrawString("Card Serial# " & txtSerial.Text, New Font("Arial", 10), System.Drawing.Brushes.Black, 0, BodyX + 130)
+        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Card Serial# " & txtSerial.Text & Environment.NewLine)
+
+        e.Graphics.DrawString("Ticket: " & cmbRide.ToString, New Font("Arial", 12), System.Drawing.Brushes.Black, 0, BodyX + 145)
+        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Ticket: " & cmbRide.ToString & Environment.NewLine)
+
+        e.Graphics.DrawString("Ticket Value: " & lblRideValue.ToString, New Font("Arial", 10), System.Drawing.Brushes.Black, 0, BodyX + 165)
+        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Ticket Value: " & lblRideValue.ToString & Environment.NewLine)
+
+        If SplashFrm.QRorBar = "True" Then
+            e.Graphics.DrawImage(QRBarGenerator("QR", "Lorrolix.PK" & "-" & QRTicketNo.Substring(QRTicketNo.IndexOf("-") + 1, QRTicketNo.Length - QRTicketNo.IndexOf("-") - 1)), 60, BodyX + 180, 100, 100)
+        Else
+            e.Graphics.DrawImage(QRBarGenerator("BAR", "Lorrolix.PK" & "-" & QRTicketNo.Substring(QRTicketNo.IndexOf("-") + 1, QRTicketNo.Length - QRTicketNo.IndexOf("-") - 1)), 20, BodyX + 180, 200, 100)
+        End If
+        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Lorrolix.PK" & "-" & QRTicketNo.Substring(QRTicketNo.IndexOf("-") + 1, QRTicketNo.Length - QRTicketNo.IndexOf("-") - 1) & Environment.NewLine)
+        e.Graphics.DrawString("Card Balance Rs. " & txtNewBalance.Text, New Font("Arial", 10), System.Drawing.Brushes.Black, 0, BodyX + 280)
+        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Card Balance Rs. " & txtNewBalance.Text & Environment.NewLine)
+        e.Graphics.DrawString("Card Bonus# " & txtNewBonus.Text, New Font("Arial", 10), System.Drawing.Brushes.Black, 0, BodyX + 295)
+        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Card Bonus# " & txtNewBonus.Text & Environment.NewLine)
+        srIn = New StreamReader(Application.StartupPath & "\PrintFooter.txt")
+        TextLine = srIn.ReadToEnd()
+        srIn.Close()
+        e.Graphics.DrawString(TextLine, New Font("Arial", 12), System.Drawing.Brushes.Black, 0, BodyX + 310)
+        e.Graphics.DrawString("Powered by: LORROLIX.pk", New Font("Arial", 7), System.Drawing.Brushes.Black, 0, BodyX + 395)
+    End Sub
+End Class

@@ -1,0 +1,57 @@
+Partial Class TicketsFrm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnCardSale As Button
+    Friend WithEvents Label1 As Label
+    Friend WithEvents txtRFIDID As TextBox
+    Friend WithEvents Label3 As Label
+    Friend WithEvents GroupBox1 As GroupBox
+    Friend WithEvents BGWRFIDChangeDetector As System.ComponentModel.BackgroundWorker
+    Friend WithEvents Label10 As Label
+    Friend WithEvents Label17 As Label
+    Friend WithEvents btnQty1 As Button
+    Friend WithEvents tmrDBWrite As Timer
+    Friend WithEvents GroupBox4 As GroupBox
+    Friend WithEvents GroupBox5 As GroupBox
+    Friend WithEvents GVCurrentSales As DataGridView
+    Friend WithEvents GroupBox6 As GroupBox
+    Friend WithEvents lblPrice01 As Label
+    Friend WithEvents PictureBox2 As PictureBox
+    Friend WithEvents PictureBox1 As PictureBox
+    Friend WithEvents Item05 As Panel
+    Friend WithEvents lblPrice05 As Label
+    Friend WithEvents Item04 As Panel
+    Friend WithEvents lblPrice04 As Label
+    Friend WithEvents Item08 As Panel
+    Friend WithEvents lblPrice08 As Label
+    Friend WithEvents Item03 As Panel
+    Friend WithEvents lblPrice03 As Label
+    Friend WithEvents Item07 As Panel
+    Friend WithEvents lblPrice07 As Label
+    Friend WithEvents Item02 As Panel
+    Friend WithEvents lblPrice02 As Label
+    Friend WithEvents Item06 As Panel
+    Friend WithEvents lblPrice06 As Label
+    Friend WithEvents Item01 As Panel
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Label7 As Label
+    Friend WithEvents lblDetails As Label
+    Friend WithEvents btnCashSales As Button
+    Friend WithEvents txtNewBalance As Label
+    Friend WithEvents txtCurrentBalance As Label
+    Friend WithEvents txtSerial As Label
+    Friend WithEvents txtName As Label
+    Friend WithEvents txtExpiry As Label
+    Friend WithEvents txtDetails As Label
+    Friend WithEvents btnShowReport As Button
+    Friend WithEvents lblTotalAmount As Button
+    Friend WithEvents btnAmt0 As Button
+    Friend WithEvents btnQty3 As Button
+    Friend WithEvents btnQty5 As Button
+    Friend WithEvents txtAmount As TextBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents GroupBox2 As GroupBox
+    Friend WithEvents lblItemName05 As Label
+    Friend WithEvents lblItemName04 As Label
+    Friend WithEvents lblItemName08 As Label
+End Class
