@@ -2,7 +2,7 @@ Imports System.IO
 Partial Public Class TicketsFrm
     Inherits System.Windows.Forms.Form
 
-    Dim ClubbedTicketParameters As ArrayList
+    Dim ClubbedTicketParameters As New ArrayList
     Dim ClubbedTicketParametersQR As String
     Public TicketNo As String
     Public QRTicketNo As String

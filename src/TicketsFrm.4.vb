@@ -433,6 +433,10 @@ Partial Public Class TicketsFrm
         ' RFIDIDWRITE and CashSale are set before the timer starts, so the write step it triggers
         ' sees them.
         If TOTALAMOUNT > 0 Or GVCurrentSales.Rows.Count > 0 Then
+            If SplashFrm.DefaultCustomerRegistration = "True" Then
+                ShowAddCustomersPanel()
+                Exit Sub
+            End If
             CashSale = True
             PopupFrm.Show()
             DisableAllButtons()
@@ -485,11 +489,11 @@ Partial Public Class TicketsFrm
         tmrDBWrite.Start()
     End Sub
     Private Sub btnShowReport_Click(sender As Object, e As EventArgs) Handles btnShowReport.Click
-        ReportsPopup.txtRFIDID = txtRFIDID.Text
         ' The popup is closed and reopened so that it shows with the current card ID.
         If ReportsPopup.Visible Then
             ReportsPopup.Close()
         End If
+        ReportsPopup.txtRFIDID = txtRFIDID.Text
         ReportsPopup.Show()
     End Sub
 

@@ -25,7 +25,7 @@ Partial Public Class TicketsFrm
     Friend WithEvents btnItem5 As System.Windows.Forms.Button
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
 
-    Dim TotalItemsinView As Integer
+    Dim TotalItemsinView As Integer = 8
     Public Shared BGWRunning As Integer
     Dim SelectedItem As String
     Dim SelectedItemPrice As String
@@ -33,7 +33,7 @@ Partial Public Class TicketsFrm
     Dim TOTALAMOUNT As Double
     Dim VoucherValid As String
     Dim VoucherAmountPercentage As String
-    Dim ItemStartIndex As Integer
+    Dim ItemStartIndex As Integer = 1
 
     Dim RFIDScanned As String
 
@@ -58,7 +58,7 @@ Partial Public Class TicketsFrm
         GVCurrentSales.AllowUserToResizeRows = False
     End Sub
 
-    Private Sub TicketsFrm_Load(sender As Object, e As EventArgs)
+    Private Sub TicketsFrm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Width = 984
         Height = 597
         If SplashFrm.POSReportPrint = "True" Then
@@ -95,7 +95,7 @@ Partial Public Class TicketsFrm
         AddHandler KeyUp, AddressOf Me.KeyUpHandler
     End Sub
 
-    Private Sub KeyUpHandler(o, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub KeyUpHandler(o As Object, e As System.Windows.Forms.KeyEventArgs)
         e.SuppressKeyPress = True
         ' F9 shows reprint, A to E press the item buttons, X shows all, and Page Down and Page Up
         ' change the page.
@@ -202,11 +202,11 @@ Partial Public Class TicketsFrm
 
     End Sub
 
-    Private Sub TjcmetsFrm_Closed(sender As Object, e As EventArgs)
+    Private Sub TjcmetsFrm_Closed(sender As Object, e As EventArgs) Handles Me.FormClosed
         BGWRunning = 0
     End Sub
 
-    Private Sub TicketsFrm_Closing(sender As Object, e As EventArgs)
+    Private Sub TicketsFrm_Closing(sender As Object, e As EventArgs) Handles Me.FormClosing
         SplashFrm.RFIDID = ""
         SplashFrm.RFIDBLOCKDATA = ""
         BGWRunning = 0
