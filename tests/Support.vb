@@ -33,6 +33,11 @@ Public Class Database
             .UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory})
         Do Until Server.StandardOutput.ReadLine().StartsWith("listening")
         Loop
+        ' The program reads its print files and writes LastPrint.txt where its executable lies,
+        ' which under the test runner is the runner's folder.
+        For Each Name In {"PrintHeader.txt", "PrintFooter.txt"}
+            IO.File.Copy(Name, IO.Path.Combine(Application.StartupPath, Name), True)
+        Next
         SplashFrm.RFIDID = ""
         SplashFrm.RFIDIDWRITE = ""
         SplashFrm.NFCPause = False
@@ -40,16 +45,24 @@ Public Class Database
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        UI.CloseAll()
+        CloseAll()
         Server.Kill()
         Server.WaitForExit()
-        SqlConnection.ClearAllPools()
+        Data.SqlClient.SqlConnection.ClearAllPools()
     End Sub
 
-    Public Shared Function Value(sql As String, ParamArray values() As Object) As String
-        Dim Table = CoreFunctions.Query(sql, values)
-        Return If(Table.Rows.Count = 0, Nothing, Table.Rows(0)(0).ToString)
-    End Function
+End Class
+
+''' <summary>
+''' Each test runs on its own fresh database.
+''' </summary>
+Public MustInherit Class Job
+    Implements IDisposable
+    Private ReadOnly Db As New Database
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Db.Dispose()
+    End Sub
 End Class
 
 Public Module UI
@@ -109,19 +122,57 @@ Public Module UI
     ''' Starts the program as its start form does, and waits for the Till Open screen.
     ''' </summary>
     Public Function Start() As TillOpenFrm
-        Messages.Clear()
-        Dim Splash As New SplashFrm
-        Splash.Show()
-        WaitFor(Function() Open(Of TillOpenFrm)() IsNot Nothing, 15000)
+        GamePOS.My.MyProject.Forms.SplashFrm.Show()
+        WaitFor(Function() Open(Of TillOpenFrm)() IsNot Nothing, 10000)
         Return Open(Of TillOpenFrm)()
     End Function
 
+    ''' <summary>
+    ''' Closes every form, the start form last (closing the Till Open screen shows it again).
+    ''' </summary>
     Public Sub CloseAll()
-        For Each Form In Application.OpenForms.Cast(Of Form).ToList()
-            Form.Close()
+        For Round = 1 To 3
+            For Each Form In Application.OpenForms.Cast(Of Form).OrderBy(Function(f) TypeOf f Is SplashFrm).ToList()
+                Form.Close()
+                Pump(200)
+            Next
         Next
+        Messages.Clear()
+        Answers.Clear()
+        Press = ""
+    End Sub
+
+    ''' <summary>
+    ''' Raises a key on a form, as its KeyPreview handlers see it.
+    ''' </summary>
+    Public Sub Key(Form As Form, KeyCode As Keys)
+        GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form, {New KeyEventArgs(KeyCode)})
         Pump(300)
     End Sub
+
+    Public Sub Click(Target As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {EventArgs.Empty})
+        Pump(100)
+    End Sub
+
+    ''' <summary>
+    ''' Starts the program, opens the till with F1 and opens the ticket screen from the main screen.
+    ''' </summary>
+    Public Function OpenTickets() As TicketsFrm
+        Key(Start(), Keys.F1)
+        Open(Of MainFrm)().btnTickets.PerformClick()
+        WaitFor(Function() Open(Of TicketsFrm)() IsNot Nothing)
+        Pump(500)
+        Return Open(Of TicketsFrm)()
+    End Function
+
+    ''' <summary>
+    ''' The first row that a query of the database gives, as text with its values joined by "|".
+    ''' </summary>
+    Public Function Value(sql As String, ParamArray values() As Object) As String
+        Dim Table = CoreFunctions.Query(sql, values)
+        Return If(Table.Rows.Count = 0, Nothing, String.Join("|", Table.Rows(0).ItemArray))
+    End Function
 
     Public Function NewPrints(Action As Action, Optional Count As Integer = 1) As String()
         IO.Directory.CreateDirectory(PrintFolder)
