@@ -54,9 +54,9 @@ Public Class PasswordForm
         If e.KeyCode = Keys.Enter Then
             Try
                 Me.SecretPassword = sender.text
-                ' The password is stored before Dispose, which closes the modal dialog and lets
+                ' The password is stored before Close, which ends the modal dialog and lets
                 ' ShowDialog return.
-                Me.Dispose()
+                Me.Close()
             Catch ex As Exception
 
             End Try
@@ -65,7 +65,7 @@ Public Class PasswordForm
     Private Sub Submitbtn_Pressed(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Me.SecretPassword = IBox.Text
-            Me.Dispose()
+            Me.Close()
         Catch ex As Exception
 
         End Try

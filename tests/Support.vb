@@ -8,7 +8,10 @@ Public Class Database
     Implements IDisposable
 
     Public Shared ReadOnly Root As String = FindRoot(AppDomain.CurrentDomain.BaseDirectory)
-    Private ReadOnly Server As Process
+    ''' <summary>
+    ''' The stand-in of the current test; one left by a test that failed in its constructor is ended.
+    ''' </summary>
+    Private Shared Server As Process
 
     Private Shared Function FindRoot(Folder As String) As String
         Do Until IO.File.Exists(IO.Path.Combine(Folder, "src/Database/GamePOS.sql"))
@@ -27,6 +30,7 @@ Public Class Database
     Public Sub New()
         Dim Sample = IO.Path.GetTempFileName()
         IO.File.WriteAllText(Sample, IO.File.ReadAllText(IO.Path.Combine(Root, "stubs/SqlServer/SampleData.sql")).Replace("__POSMAC__", MAC()))
+        If Server IsNot Nothing Then Dispose()
         Dim DataFile = IO.Path.GetTempFileName()
         IO.File.Delete(DataFile)
         Server = Process.Start(New ProcessStartInfo("mono", "SqlServer.exe --data " & DataFile & " " & IO.Path.Combine(Root, "src/Database/GamePOS.sql") & " " & Sample) With {
@@ -41,13 +45,15 @@ Public Class Database
         SplashFrm.RFIDID = ""
         SplashFrm.RFIDIDWRITE = ""
         SplashFrm.NFCPause = False
+        SplashFrm.LastReprintTime = ""
         IO.File.Delete(UI.CardFile)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         CloseAll()
-        Server.Kill()
+        If Not Server.HasExited Then Server.Kill()
         Server.WaitForExit()
+        Server = Nothing
         Data.SqlClient.SqlConnection.ClearAllPools()
     End Sub
 
@@ -194,6 +200,30 @@ Public Module UI
         Return Run("pdftotext", "-layout """ & File & """ -")
     End Function
 
+    ''' <summary>
+    ''' The text of the QR code or barcode on a printed page.
+    ''' </summary>
+    Public Function Barcode(File As String) As String
+        Dim Png = IO.Path.GetTempFileName()
+        Run("pdftoppm", "-r 300 -png -singlefile """ & File & """ " & Png)
+        Using Page As New Bitmap(Png & ".png")
+            Dim Reader As New ZXing.BarcodeReader
+            Reader.Options.TryHarder = True
+            Return Reader.Decode(Page)?.Text
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' The lines that the last sale wrote for a reprint.
+    ''' </summary>
+    Public Function LastPrint() As String()
+        Return IO.File.ReadAllLines(IO.Path.Combine(Application.StartupPath, "LastPrint.txt"))
+    End Function
+
+    Public Function Cells(Grid As DataGridView, Row As Integer) As String
+        Return String.Join("|", Grid.Rows(Row).Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))
+    End Function
+
     Public Function Run(Program As String, Arguments As String) As String
         Dim Info As New ProcessStartInfo(Program, Arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using P = Process.Start(Info)
@@ -215,7 +245,10 @@ Public Module UI
             Dim Box = Controls.OfType(Of TextBox).FirstOrDefault()
             If Box IsNot Nothing And Answers.Count > 0 Then Box.Text = Answers.Dequeue()
             Dim Button = Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = Press Or (Box IsNot Nothing And (b.Text = "OK" Or b.Text = "Submit")))
-            If Button IsNot Nothing Then Button.PerformClick()
+            If Button IsNot Nothing Then
+                Messages.Add(Dialog.Name)
+                Button.PerformClick()
+            End If
         Next
     End Sub
 
