@@ -1,6 +1,5 @@
-' Test support: a fresh SQL Server stand-in with the schema and the sample data for each test class,
+' Test support: a fresh SQL Server stand-in with the schema and the sample data for each test,
 ' taps on the card reader stand-in, and an answerer for the modal dialogs that the screens show.
-Imports System.Reflection
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 

@@ -1,13 +1,4 @@
 ' Stand-in for SQL Server for GamePOS, speaking part of TDS 7.4 and running on SQLite: settings, listener, TDS.
-Imports System.Configuration
-Imports System.Globalization
-Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Text
-Imports System.Text.RegularExpressions
-Imports System.Threading
-Imports Mono.Data.Sqlite
 
 Module Program
     Friend DataFile, User, Password As String

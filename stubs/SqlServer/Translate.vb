@@ -1,6 +1,4 @@
 ' Stand-in for SQL Server for GamePOS, speaking part of TDS 7.4 and running on SQLite: T-SQL forms GamePOS uses, made SQLite.
-Imports System.Text
-Imports System.Text.RegularExpressions
 
 Module Translate
     Const RI As RegexOptions = RegexOptions.IgnoreCase
