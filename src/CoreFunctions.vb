@@ -74,13 +74,11 @@ Module CoreFunctions
     ''' </summary>
     Public Function ConfirmedQueryExecution_WithReturnValue(query As String) As String
         Try
-            Using Connection As New SqlConnection(ConnectionString())
-                Connection.Open()
-                Using Transaction = Connection.BeginTransaction(), Command As New SqlCommand(query, Connection, Transaction)
-                    Dim Result = Command.ExecuteScalar()
-                    Transaction.Commit()
-                    Return Convert.ToString(Result)
-                End Using
+            Using Command = OpenCommand(query, {}), Connection = Command.Connection
+                Command.Transaction = Connection.BeginTransaction()
+                Dim Result = Command.ExecuteScalar()
+                Command.Transaction.Commit()
+                Return Convert.ToString(Result)
             End Using
         Catch ex As Exception
             Return ""
