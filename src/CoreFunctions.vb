@@ -69,12 +69,12 @@ Module CoreFunctions
     End Sub
 
     ''' <summary>
-    ''' Runs the batch as one transaction and returns its selected value as text, or "" when any
-    ''' statement fails and nothing is kept.
+    ''' Runs the batch, whose values bind to @p0, @p1 ... in order, as one transaction and returns
+    ''' its selected value as text, or "" when any statement fails and nothing is kept.
     ''' </summary>
-    Public Function ConfirmedQueryExecution_WithReturnValue(query As String) As String
+    Public Function ConfirmedQueryExecution_WithReturnValue(query As String, ParamArray values() As Object) As String
         Try
-            Using Command = OpenCommand(query, {}), Connection = Command.Connection
+            Using Command = OpenCommand(query, values), Connection = Command.Connection
                 Command.Transaction = Connection.BeginTransaction()
                 Dim Result = Command.ExecuteScalar()
                 Command.Transaction.Commit()

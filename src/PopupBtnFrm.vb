@@ -18,8 +18,9 @@ Public Class PopupBtnFrm
         End If
 
         If e.KeyCode = Keys.F2 Then
-            ' F2 clears the pending card ID before closing.
+            ' F2 answers No, as the No button does.
             SplashFrm.RFIDIDWRITE = ""
+            SplashFrm.RFIDWRITESTATUS = 3
             Me.Close()
             Exit Sub
         End If

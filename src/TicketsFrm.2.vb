@@ -47,20 +47,20 @@ Partial Public Class TicketsFrm
                     TicketNo = t.ToString
 
                     Dim NormalWriteUpdateQuery As String =
-                        "update tbl_Card set dbActualCost = (dbActualCost - " & lblRideValue.ToString & "), dbBonusCost = '" & txtNewBonus.Text & "', dbExpiry = '" & dbexpiry.ToString("yyyyMMdd") & "', dbAvatar = dbAvatar, dbCardCategory = 'Game', dbTimeStart = '00:00', dbTimeEnd = '00:00', dbActive = 'TRUE', dbPoints = dbPoints, dbSystemID = '" & SplashFrm.SystemID.ToString & "', dbIssued = 'TRUE', dbLastUpdated = getdate() where dbRFID = '" & txtRFIDID.Text & "'; Insert into tbl_LogsCard (dbRFID, dbName, dbSerial, dbCardCategory, dbCardLocation, dbGameCategory, dbActualCost, dbBonusCost, dbExpiry, dbAvatar, dbTimeStart, dbTimeEnd, dbActive, dbPoints, dbSystemID, dbIssued, dbRemarks, dbValue, dbPOSID) " _
-                        & " ((select dbRFID, dbName, dbSerial, dbCardCategory, dbCardLocation, dbGameCategory, dbActualCost, dbBonusCost, dbExpiry, dbAvatar, dbTimeStart, dbTimeEnd, dbActive, dbPoints, dbSystemID, dbIssued, '" & Remarks & "', '" & lblRideValue.ToString & "', '" & SplashFrm.POSID & "' from tbl_Card with(nolock) where dbRFID = '" & txtRFIDID.Text & "'));" _
-                        & "delete from tbl_Cardtranstemp where dbRFID = '" & txtRFIDID.Text & "';" _
-                        & "insert into tbl_LogsDeviceTrans (dbDateTime, dbDeviceID, dbRFID, dbRemarks, dbTransaction, dbAmount, dbType) values(getdate(), '" & cmbRide.ToString & "', '" & txtRFIDID.Text & "','Normal Play','1','" & lblRideValue.ToString & "', 'TICKET');"
+                        "update tbl_Card set dbActualCost = (dbActualCost - @p0), dbBonusCost = @p1, dbExpiry = @p2, dbAvatar = dbAvatar, dbCardCategory = 'Game', dbTimeStart = '00:00', dbTimeEnd = '00:00', dbActive = 'TRUE', dbPoints = dbPoints, dbSystemID = @p3, dbIssued = 'TRUE', dbLastUpdated = getdate() where dbRFID = @p4; Insert into tbl_LogsCard (dbRFID, dbName, dbSerial, dbCardCategory, dbCardLocation, dbGameCategory, dbActualCost, dbBonusCost, dbExpiry, dbAvatar, dbTimeStart, dbTimeEnd, dbActive, dbPoints, dbSystemID, dbIssued, dbRemarks, dbValue, dbPOSID) " _
+                        & " ((select dbRFID, dbName, dbSerial, dbCardCategory, dbCardLocation, dbGameCategory, dbActualCost, dbBonusCost, dbExpiry, dbAvatar, dbTimeStart, dbTimeEnd, dbActive, dbPoints, dbSystemID, dbIssued, @p5, @p0, @p6 from tbl_Card with(nolock) where dbRFID = @p4));" _
+                        & "delete from tbl_Cardtranstemp where dbRFID = @p4;" _
+                        & "insert into tbl_LogsDeviceTrans (dbDateTime, dbDeviceID, dbRFID, dbRemarks, dbTransaction, dbAmount, dbType) values(getdate(), @p7, @p4,'Normal Play','1',@p0, 'TICKET');"
                     If VoucherValid = 1 Then
                         If VoucherExpirable = "TRUE" Then
-                            NormalWriteUpdateQuery = NormalWriteUpdateQuery + "update tbl_VoucherBonus set dbExpired = getdate() where dbVoucher = '" & Voucher & "';" & "insert into tbl_LogsVoucherBonus (dbPOSID, dbVoucher, dbAmountPercentage, dbBonusPercentage, dbDate, dbExpirable, dbExpired, dbExpiry, dbUsageRemarks, dbRemarks, dbAmount, dbBonus) values ('" & SplashFrm.POSID & "', (select dbVoucher from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbAmountPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbBonusPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbDate from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbExpirable from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select  dbExpired from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select  dbExpiry from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'),'" & VoucherRemarks & "-" & "Tickets Sold" & "-" & "1" & "-" & cmbRide.ToString & "-" & txtRFIDID.Text & "', 'Voucher Used', '" & lblRideValue.ToString & "', '" & "0" & "');"
+                            NormalWriteUpdateQuery = NormalWriteUpdateQuery + "update tbl_VoucherBonus set dbExpired = getdate() where dbVoucher = @p8;" & "insert into tbl_LogsVoucherBonus (dbPOSID, dbVoucher, dbAmountPercentage, dbBonusPercentage, dbDate, dbExpirable, dbExpired, dbExpiry, dbUsageRemarks, dbRemarks, dbAmount, dbBonus) values (@p6, (select dbVoucher from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select dbAmountPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select dbBonusPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select dbDate from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select dbExpirable from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select  dbExpired from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select  dbExpiry from tbl_VoucherBonus with(nolock) where dbVoucher = @p8),@p9, 'Voucher Used', @p0, '" & "0" & "');"
                         Else
-                            NormalWriteUpdateQuery = NormalWriteUpdateQuery + "insert into tbl_LogsVoucherBonus (dbPOSID, dbVoucher, dbAmountPercentage, dbBonusPercentage, dbDate, dbExpirable, dbExpired, dbExpiry, dbUsageRemarks, dbRemarks, dbAmount, dbBonus) values ('" & SplashFrm.POSID & "', (select dbVoucher from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbAmountPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbBonusPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbDate from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbExpirable from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select  dbExpired from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select  dbExpiry from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'),'" & VoucherRemarks & "-" & "Tickets Sold" & "-" & "1" & "-" & cmbRide.ToString & "-" & txtRFIDID.Text & "', 'Voucher Used', '" & lblRideValue.ToString & "', '" & "0" & "');"
+                            NormalWriteUpdateQuery = NormalWriteUpdateQuery + "insert into tbl_LogsVoucherBonus (dbPOSID, dbVoucher, dbAmountPercentage, dbBonusPercentage, dbDate, dbExpirable, dbExpired, dbExpiry, dbUsageRemarks, dbRemarks, dbAmount, dbBonus) values (@p6, (select dbVoucher from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select dbAmountPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select dbBonusPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select dbDate from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select dbExpirable from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select  dbExpired from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select  dbExpiry from tbl_VoucherBonus with(nolock) where dbVoucher = @p8),@p9, 'Voucher Used', @p0, '" & "0" & "');"
                         End If
                     End If
-                    NormalWriteUpdateQuery = NormalWriteUpdateQuery + "insert into tbl_LogsGameTicketTrans (dbDateTime, dbTicketName, dbRFID, dbRemarks, dbTransaction, dbAmount) values(getdate(), '" & cmbRide.ToString & "', '" & txtRFIDID.Text & "','Normal Play','1','" & lblRideValue.ToString & "');select CAST(scope_identity() AS int);"
+                    NormalWriteUpdateQuery = NormalWriteUpdateQuery + "insert into tbl_LogsGameTicketTrans (dbDateTime, dbTicketName, dbRFID, dbRemarks, dbTransaction, dbAmount) values(getdate(), @p7, @p4,'Normal Play','1',@p0);select CAST(scope_identity() AS int);"
                     Dim LastTicketID As String
-                    LastTicketID = CoreFunctions.ConfirmedQueryExecution_WithReturnValue(NormalWriteUpdateQuery)
+                    LastTicketID = CoreFunctions.ConfirmedQueryExecution_WithReturnValue(NormalWriteUpdateQuery, lblRideValue.ToString, txtNewBonus.Text, dbexpiry.ToString("yyyyMMdd"), SplashFrm.SystemID.ToString, txtRFIDID.Text, Remarks, SplashFrm.POSID, cmbRide.ToString, Voucher, VoucherRemarks & "-" & "Tickets Sold" & "-" & "1" & "-" & cmbRide.ToString & "-" & txtRFIDID.Text)
                     If LastTicketID <> "" Then
                         Tickets = Tickets + 1
                         TicketsSold = TicketsSold + 1
@@ -155,20 +155,20 @@ Partial Public Class TicketsFrm
                     TicketNo = t.ToString
 
                     Dim CashSaleInsertQuery As String = "Insert into tbl_LogsGameTicket (dbName, dbRemarks, dbValue, dbPOSID) " _
-                                                & " values ('" + cmbRide.ToString + "', '" + Remarks + "', '" + lblRideValue.ToString + "', '" & SplashFrm.POSID & "');" _
-                                                & " insert into tbl_TransPOS (dbPOSID, dbUserID, dbTillOpen, dbTransaction) values ('" & SplashFrm.POSID & "','" & SplashFrm.UserID & "','" & SplashFrm.TillOpen & "','" & lblRideValue.ToString & "');"
-                    CashSaleInsertQuery = CashSaleInsertQuery + "insert into tbl_LogsDeviceTrans (dbDateTime, dbDeviceID, dbRFID, dbRemarks, dbTransaction, dbAmount, dbType) values(getdate(), '" & cmbRide.ToString & "', '" & txtRFIDID.Text & "','Normal Play','1','" & lblRideValue.ToString & "', 'TICKET');"
+                                                & " values (@p7, @p5, @p0, @p6);" _
+                                                & " insert into tbl_TransPOS (dbPOSID, dbUserID, dbTillOpen, dbTransaction) values (@p6,@p10,@p11,@p0);"
+                    CashSaleInsertQuery = CashSaleInsertQuery + "insert into tbl_LogsDeviceTrans (dbDateTime, dbDeviceID, dbRFID, dbRemarks, dbTransaction, dbAmount, dbType) values(getdate(), @p7, @p4,'Normal Play','1',@p0, 'TICKET');"
                     If VoucherValid = 1 Then
                         If VoucherExpirable = "TRUE" Then
-                            CashSaleInsertQuery = CashSaleInsertQuery + "update tbl_VoucherBonus set dbExpired = getdate() where dbVoucher = '" & Voucher & "';" & "insert into tbl_LogsVoucherBonus (dbPOSID, dbVoucher, dbAmountPercentage, dbBonusPercentage, dbDate, dbExpirable, dbExpired, dbExpiry, dbUsageRemarks, dbRemarks, dbAmount, dbBonus) values ('" & SplashFrm.POSID & "', (select dbVoucher from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbAmountPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbBonusPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbDate from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbExpirable from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select  dbExpired from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select  dbExpiry from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'),'" & VoucherRemarks & "-" & "Tickets Sold" & "-" & "1" & "-" & cmbRide.ToString & "-" & txtRFIDID.Text & "', 'Voucher Used', '" & lblRideValue.ToString & "', '" & "0" & "');"
+                            CashSaleInsertQuery = CashSaleInsertQuery + "update tbl_VoucherBonus set dbExpired = getdate() where dbVoucher = @p8;" & "insert into tbl_LogsVoucherBonus (dbPOSID, dbVoucher, dbAmountPercentage, dbBonusPercentage, dbDate, dbExpirable, dbExpired, dbExpiry, dbUsageRemarks, dbRemarks, dbAmount, dbBonus) values (@p6, (select dbVoucher from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select dbAmountPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select dbBonusPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select dbDate from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select dbExpirable from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select  dbExpired from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select  dbExpiry from tbl_VoucherBonus with(nolock) where dbVoucher = @p8),@p9, 'Voucher Used', @p0, '" & "0" & "');"
                         Else
-                            CashSaleInsertQuery = CashSaleInsertQuery + "insert into tbl_LogsVoucherBonus (dbPOSID, dbVoucher, dbAmountPercentage, dbBonusPercentage, dbDate, dbExpirable, dbExpired, dbExpiry, dbUsageRemarks, dbRemarks, dbAmount, dbBonus) values ('" & SplashFrm.POSID & "', (select dbVoucher from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbAmountPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbBonusPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbDate from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select dbExpirable from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select  dbExpired from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'), (select  dbExpiry from tbl_VoucherBonus with(nolock) where dbVoucher = '" & Voucher & "'),'" & VoucherRemarks & "-" & "Tickets Sold" & "-" & "1" & "-" & cmbRide.ToString & "-" & txtRFIDID.Text & "', 'Voucher Used', '" & lblRideValue.ToString & "', '" & "0" & "');"
+                            CashSaleInsertQuery = CashSaleInsertQuery + "insert into tbl_LogsVoucherBonus (dbPOSID, dbVoucher, dbAmountPercentage, dbBonusPercentage, dbDate, dbExpirable, dbExpired, dbExpiry, dbUsageRemarks, dbRemarks, dbAmount, dbBonus) values (@p6, (select dbVoucher from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select dbAmountPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select dbBonusPercentage from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select dbDate from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select dbExpirable from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select  dbExpired from tbl_VoucherBonus with(nolock) where dbVoucher = @p8), (select  dbExpiry from tbl_VoucherBonus with(nolock) where dbVoucher = @p8),@p9, 'Voucher Used', @p0, '" & "0" & "');"
                         End If
                     End If
-                    CashSaleInsertQuery = CashSaleInsertQuery + "insert into tbl_LogsGameTicketTrans (dbDateTime, dbTicketName, dbRFID, dbRemarks, dbTransaction, dbAmount) values(getdate(), '" & cmbRide.ToString & "', '" & txtRFIDID.Text & "','Normal Play','1','" & lblRideValue.ToString & "');select CAST(scope_identity() AS int);"
+                    CashSaleInsertQuery = CashSaleInsertQuery + "insert into tbl_LogsGameTicketTrans (dbDateTime, dbTicketName, dbRFID, dbRemarks, dbTransaction, dbAmount) values(getdate(), @p7, @p4,'Normal Play','1',@p0);select CAST(scope_identity() AS int);"
 
                     Dim LastTicketID As String
-                    LastTicketID = CoreFunctions.ConfirmedQueryExecution_WithReturnValue(CashSaleInsertQuery)
+                    LastTicketID = CoreFunctions.ConfirmedQueryExecution_WithReturnValue(CashSaleInsertQuery, lblRideValue.ToString, txtNewBonus.Text, dbexpiry.ToString("yyyyMMdd"), SplashFrm.SystemID.ToString, txtRFIDID.Text, Remarks, SplashFrm.POSID, cmbRide.ToString, Voucher, VoucherRemarks & "-" & "Tickets Sold" & "-" & "1" & "-" & cmbRide.ToString & "-" & txtRFIDID.Text, SplashFrm.UserID, SplashFrm.TillOpen)
                     If LastTicketID <> "" Then
                         Tickets = Tickets + 1
                         TicketsSold = TicketsSold + 1
@@ -232,6 +232,8 @@ Partial Public Class TicketsFrm
             DisableCardButtons()
             CashSale = False
         End If
+        ' While the card is still awaited the timer runs on, and the voucher stays for the sale.
+        If tmrDBWrite.Enabled Then Exit Sub
         If VoucherValid = 1 Then
             VoucherValid = 0
             GetItemsList(LastItemType)
@@ -250,16 +252,16 @@ Partial Public Class TicketsFrm
         srIn.Close()
         Dim BodyX As Integer = 0
         e.Graphics.DrawString(TextLine, New Font("Arial", 12), System.Drawing.Brushes.Black, 0, BodyX + 10)
-        e.Graphics.DrawString("Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd hh:mm"), New Font("Arial", 10), System.Drawing.Brushes.Black, 0, BodyX + 100)
-        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd hh:mm") & Environment.NewLine)
+        e.Graphics.DrawString("Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm"), New Font("Arial", 10), System.Drawing.Brushes.Black, 0, BodyX + 100)
+        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm") & Environment.NewLine)
 
         Dim DBDayOfYear As Integer = CoreFunctions.CorrectedNow.DayOfYear
         Dim DBWeeksInYear_ As Integer
         Dim DBWeeksInYear As Integer = 52
         If Date.IsLeapYear(CoreFunctions.CorrectedNow.Year) = True Then
-            DBWeeksInYear_ = 365
-        Else
             DBWeeksInYear_ = 366
+        Else
+            DBWeeksInYear_ = 365
         End If
         Dim DBWeek As Integer
         DBWeek = DBDayOfYear / DBWeeksInYear_ * DBWeeksInYear

@@ -32,18 +32,18 @@ Partial Public Class TicketsFrm
         ' The header is allowed about 90 units, since the date line sits at y = 100. A longer
         ' header overlaps the lines below it.
         e.Graphics.DrawString(MyDataToPrint1, New Font("Arial", 12), Brushes.Black, 0, line + 10)
-        e.Graphics.DrawString("Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd hh:mm"), New Font("Arial", 10), Brushes.Black, 0, line + 100)
+        e.Graphics.DrawString("Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm"), New Font("Arial", 10), Brushes.Black, 0, line + 100)
         ' LastPrint.txt is only appended to, never cleared here, so it grows with every print.
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd hh:mm") + Environment.NewLine)
+        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm") + Environment.NewLine)
 
         Dim Now_In_Days As Integer = CoreFunctions.CorrectedNow.DayOfYear
         Dim DaysInYear As Integer
         Dim WeeksInYear As Integer = 52
 
         If DateTime.IsLeapYear(CoreFunctions.CorrectedNow.Year) Then
-            DaysInYear = 365
-        Else
             DaysInYear = 366
+        Else
+            DaysInYear = 365
         End If
 
         ' "/" is floating division, and the result is rounded into an Integer. For example, day
@@ -94,17 +94,17 @@ Partial Public Class TicketsFrm
         Dim line As Integer = 0
 
         e.Graphics.DrawString(MyDataToPrint1, New Font("Arial", 12), Brushes.Black, 0, line + 10)
-        e.Graphics.DrawString("Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd hh:mm"), New Font("Arial", 10), Brushes.Black, 0, line + 100)
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd hh:mm") + Environment.NewLine)
+        e.Graphics.DrawString("Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm"), New Font("Arial", 10), Brushes.Black, 0, line + 100)
+        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm") + Environment.NewLine)
 
         Dim Now_In_Days As Integer = CoreFunctions.CorrectedNow.DayOfYear
         Dim DaysInYear As Integer
         Dim WeeksInYear As Integer = 52
 
         If DateTime.IsLeapYear(CoreFunctions.CorrectedNow.Year) Then
-            DaysInYear = 365
-        Else
             DaysInYear = 366
+        Else
+            DaysInYear = 365
         End If
 
         Dim NowValue As Integer = (Now_In_Days / DaysInYear) * WeeksInYear
@@ -119,8 +119,9 @@ Partial Public Class TicketsFrm
         File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Card Serial# " & txtSerial.Text + Environment.NewLine)
 
         ' Runs of consecutive ticket numbers are packed into "low-high|" ranges so the code stays
-        ' short. For example, "A-5|A-6|A-7|A-9|A-10" gives "5-7|9-10|". Everything after the first
-        ' "-" must parse as Int32, or Convert.ToInt32 throws FormatException.
+        ' short. For example, "A-5|A-6|A-7|A-9|A-10" gives "5-7|9-10|", and "A-5|A-7|A-8" gives
+        ' "5-5|7-8|". Everything after the first "-" must parse as Int32, or Convert.ToInt32
+        ' throws FormatException.
         Dim AD As String() = ClubbedTicketParametersQR.Split("|"c)
         Dim low As Integer = 0
         Dim high As Integer = 0
@@ -134,7 +135,7 @@ Partial Public Class TicketsFrm
                 If Convert.ToInt32(elem.Substring(elem.IndexOf("-") + 1, elem.Length - elem.IndexOf("-") - 1)) = high + 1 Then
                     high = Convert.ToInt32(elem.Substring(elem.IndexOf("-") + 1, elem.Length - elem.IndexOf("-") - 1))
                 Else
-                    If Not high = low Then
+                    If Not Convert.ToInt32(elem.Substring(elem.IndexOf("-") + 1, elem.Length - elem.IndexOf("-") - 1)) = low Then
                         index = index + low.ToString + "-" + high.ToString + "|"
                         low = Convert.ToInt32(elem.Substring(elem.IndexOf("-") + 1, elem.Length - elem.IndexOf("-") - 1))
                         high = low
@@ -233,17 +234,17 @@ Partial Public Class TicketsFrm
         Dim line As Integer = 0
 
         e.Graphics.DrawString(MyDataToPrint1, New Font("Arial", 12), Brushes.Black, 0, line + 10)
-        e.Graphics.DrawString("Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd hh:mm"), New Font("Arial", 10), Brushes.Black, 0, line + 100)
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd hh:mm") + Environment.NewLine)
+        e.Graphics.DrawString("Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm"), New Font("Arial", 10), Brushes.Black, 0, line + 100)
+        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm") + Environment.NewLine)
 
         Dim Now_In_Days As Integer = CoreFunctions.CorrectedNow.DayOfYear
         Dim DaysInYear As Integer
         Dim WeeksInYear As Integer = 52
 
         If DateTime.IsLeapYear(CoreFunctions.CorrectedNow.Year) Then
-            DaysInYear = 365
-        Else
             DaysInYear = 366
+        Else
+            DaysInYear = 365
         End If
 
         Dim NowValue As Integer = (Now_In_Days / DaysInYear) * WeeksInYear
@@ -268,7 +269,7 @@ Partial Public Class TicketsFrm
                 If Convert.ToInt32(elem.Substring(elem.IndexOf("-") + 1, elem.Length - elem.IndexOf("-") - 1)) = high + 1 Then
                     high = Convert.ToInt32(elem.Substring(elem.IndexOf("-") + 1, elem.Length - elem.IndexOf("-") - 1))
                 Else
-                    If Not high = low Then
+                    If Not Convert.ToInt32(elem.Substring(elem.IndexOf("-") + 1, elem.Length - elem.IndexOf("-") - 1)) = low Then
                         index = index + low.ToString + "-" + high.ToString + "|"
                         low = Convert.ToInt32(elem.Substring(elem.IndexOf("-") + 1, elem.Length - elem.IndexOf("-") - 1))
                         high = low

@@ -85,7 +85,7 @@ Partial Public Class TicketsFrm
         Try
             ' The file's last write time, to the minute, identifies the receipt being reprinted. A
             ' new write time starts the repeat count again.
-            Dim lastprintTime As String = File.GetLastWriteTime(Application.StartupPath.ToString() + "\LastPrint.txt").ToString("hh:mm")
+            Dim lastprintTime As String = File.GetLastWriteTime(Application.StartupPath.ToString() + "\LastPrint.txt").ToString("HH:mm")
             If SplashFrm.LastReprintTime <> lastprintTime Then
                 SplashFrm.LastReprintTime = lastprintTime
                 SplashFrm.LastReprintCount = 0
@@ -95,11 +95,12 @@ Partial Public Class TicketsFrm
             If SplashFrm.LastReprintTime = lastprintTime Then
                 SplashFrm.LastReprintCount = SplashFrm.LastReprintCount + 1
             End If
-            ' On the fourth attempt the file is deleted. The read below then fails into the empty
-            ' Catch, so nothing prints until the file exists again.
+            ' On the fourth attempt the file is deleted and nothing prints. A later attempt then
+            ' fails to read it and says so, until the file exists again.
             If SplashFrm.LastReprintCount > 3 Then
                 MessageBox.Show("You have attempted Re-Print(s) 03 Times", "Information")
                 File.Delete(Application.StartupPath.ToString() + "\LastPrint.txt")
+                Exit Try
             End If
 
             Dim TickeDataToPrint As StreamReader = New StreamReader(Application.StartupPath.ToString() + "\LastPrint.txt")
@@ -181,7 +182,7 @@ Partial Public Class TicketsFrm
                     ' card ticket, 5 per cash ticket. Each block prints as its own page.
                     Dim iRE As Integer = 0
                     ReDim DatatoRePrint(7)
-                    For i = 1 To FilteredDataFromPrint.Count - 1 Step 8
+                    For i = 1 To FilteredDataFromPrint.Count - 2 Step 8
 
                         For iRe = 0 To 7
                             DatatoRePrint(iRe) = FilteredDataFromPrint(i + iRe)
@@ -206,7 +207,7 @@ Partial Public Class TicketsFrm
 
                     ReDim DatatoRePrint(4)
                     ' A file that is not a whole number of blocks runs past the end and stops in
-                    ' the empty Catch. Blocks printed before that point stay printed.
+                    ' the Catch. Blocks printed before that point stay printed.
                     For i = 1 To FilteredDataFromPrint.Count - 2 Step 5
 
                         For iRe = 0 To 4
@@ -228,10 +229,13 @@ Partial Public Class TicketsFrm
             End If
 
         Catch ex As Exception
+            ' A failed read or print says so, and the button stays for another try.
+            MessageBox.Show("Reprint Failed: " & ex.Message, "Information")
+            Exit Sub
         End Try
 
-        ' The button hides after any attempt that passed the password, including failed reads. A
-        ' wrong password exits earlier and leaves it visible.
+        ' The button hides after any attempt that passed the password and did not fail. A wrong
+        ' password exits earlier and leaves it visible.
         btnReprintTicket.Visible = False
 
     End Sub

@@ -39,8 +39,14 @@ Public Class TillCloseFrm
     Private Sub KeyUpHandler(o As Object, e As KeyEventArgs)
 
         e.SuppressKeyPress = True
-        ' SplashFrm.RFIDID holds POSMAC only while CloseTill runs, then it is cleared.
+        ' SplashFrm.RFIDID holds POSMAC only while CloseTill runs, then it is cleared. RFIDScanned
+        ' holds it too, so that the worker does not take it for a card.
         If e.KeyCode = Keys.F1 And SplashFrm.ManualLogin Then
+            If (txtClosingBalance.Text = "") Then
+                MessageBox.Show("Please Enter Closing Balance", "Information")
+                Exit Sub
+            End If
+            RFIDScanned = SplashFrm.POSMAC
             SplashFrm.RFIDID = SplashFrm.POSMAC
             CloseTill(txtExpectedBalance.Text, txtClosingBalance.Text)
             SplashFrm.TillOpen = txtClosingBalance.Text
@@ -83,16 +89,19 @@ Public Class TillCloseFrm
     End Sub
     Private Sub txtRFIDID_TextChanged(sender As Object, e As EventArgs) Handles txtRFIDID.TextChanged
         ' Uses the same more-than-4-characters rule as the worker. Clearing the text below raises
-        ' this handler again, but with length 0 it does nothing.
+        ' this handler again, but with length 0 it does nothing. A refused card is forgotten, so
+        ' that the same card can be swiped again.
         If txtRFIDID.TextLength > 4 Then
             If (txtClosingBalance.Text = "") Then
                 MessageBox.Show("Please Enter Closing Balance", "Information")
                 SplashFrm.RFIDID = ""
+                RFIDScanned = ""
                 txtRFIDID.Text = ""
                 Exit Sub
             ElseIf POSLogin(txtRFIDID.Text)(0) = "" Then
                 MessageBox.Show("Invalid Card Please Try Again", "Information")
                 SplashFrm.RFIDID = ""
+                RFIDScanned = ""
                 txtRFIDID.Text = ""
                 Exit Sub
             End If
@@ -152,10 +161,9 @@ Public Class TillCloseFrm
         ' Run this Query to get The New Card Issue
         For Each rowReport1 In ReportDailySalesSummary(StatementDate.ToString("yyyy-MM-dd") + " " + SplashFrm.StartTime, (StatementDate.AddDays(SplashFrm.DaysToAdd)).ToString("yyyy-MM-dd") + " " + SplashFrm.EndTime, SplashFrm.POSID)
 
-            ' If both rows are present, the later row overwrites the earlier one instead of adding
-            ' to it.
+            ' If both rows are present, their counts are added.
             If (rowReport1(0).ToString = "New Card Issue" Or rowReport1(0).ToString = "Voucher New Card Issue") Then 'New Card Issue Or Voucher New Card Issue   
-                NewCardIssue = rowReport1(1).ToString
+                NewCardIssue = (CInt(NewCardIssue) + CInt(rowReport1(1))).ToString
             ElseIf (rowReport1(0).ToString = "Tickets Sold") Then
                 TicketsIssued = rowReport1(1).ToString
 
@@ -174,7 +182,7 @@ Public Class TillCloseFrm
         YPosition = YPosition + 70
         e.Graphics.DrawLine(New Pen(Color.Black, 2), x1, YPosition, Width, YPosition)
         YPosition = YPosition + 2
-        e.Graphics.DrawString(("Printed on: " & vbTab & CorrectedNow.ToString("yyyy-MM-dd hh:mm")), New Font("Arial", 9), Brushes.Black, (x1), YPosition)
+        e.Graphics.DrawString(("Printed on: " & vbTab & CorrectedNow.ToString("yyyy-MM-dd HH:mm")), New Font("Arial", 9), Brushes.Black, (x1), YPosition)
         YPosition = YPosition + 15
         e.Graphics.DrawString(("Statement Date:" & vbTab & StatementDate.ToString("yyyy-MM-dd")), New Font("Arial", 9), Brushes.Black, (x1), YPosition)
         YPosition = YPosition + 15

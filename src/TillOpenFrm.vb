@@ -38,8 +38,10 @@ Public Class TillOpenFrm
     End Sub
     Private Sub KeyUpHandler(ByVal o As [Object], ByVal e As KeyEventArgs)
         e.SuppressKeyPress = True
-        ' RFIDID holds POSMAC while OpenTill runs and is cleared afterwards.
+        ' RFIDID holds POSMAC while OpenTill runs and is cleared afterwards. RFIDScanned holds it
+        ' too, so that the worker does not take it for a card.
         If e.KeyCode = Keys.F1 And SplashFrm.ManualLogin = True Then
+            RFIDScanned = SplashFrm.POSMAC
             SplashFrm.RFIDID = SplashFrm.POSMAC
             CoreFunctions.OpenTill(txtOpeningBalance.Text)
             SplashFrm.TillOpen = txtOpeningBalance.Text
@@ -101,6 +103,8 @@ Public Class TillOpenFrm
             If CoreFunctions.POSLogin(txtRFIDID.Text)(0) = "" Then
                 MessageBox.Show("Invalid Card Please Try Again", "Information")
                 SplashFrm.RFIDID = ""
+                ' Forgotten, so that the same card can be swiped again.
+                RFIDScanned = ""
                 txtRFIDID.Text = ""
                 Exit Sub
             End If
@@ -133,6 +137,8 @@ Public Class TillOpenFrm
         txtOpeningBalance.Text = regex.Replace(txtOpeningBalance.Text, "")
         If txtOpeningBalance.Text = "" Then
             txtOpeningBalance.Text = "0"
+            ' The zero is selected, so that what is typed next replaces it.
+            txtOpeningBalance.SelectAll()
         End If
     End Sub
 

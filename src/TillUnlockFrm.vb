@@ -89,6 +89,8 @@ Public Class TillUnlockFrm
             If LoginData(0) = "" Then
                 MessageBox.Show("Invalid Card Please Try Again", "Information")
                 SplashFrm.RFIDID = ""
+                ' Forgotten, so that the same card can be swiped again.
+                RFIDScanned = ""
                 ' Clearing the text re-enters this handler with length 0, which does nothing.
                 txtRFIDID.Text = ""
                 Exit Sub

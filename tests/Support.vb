@@ -11,6 +11,10 @@ Public Class Database
     ''' The stand-in of the current test; one left by a test that failed in its constructor is ended.
     ''' </summary>
     Private Shared Server As Process
+    ''' <summary>
+    ''' The SQLite file of the current test's stand-in.
+    ''' </summary>
+    Public Shared DataFile As String
 
     Private Shared Function FindRoot(Folder As String) As String
         Do Until IO.File.Exists(IO.Path.Combine(Folder, "src/Database/GamePOS.sql"))
@@ -30,7 +34,7 @@ Public Class Database
         Dim Sample = IO.Path.GetTempFileName()
         IO.File.WriteAllText(Sample, IO.File.ReadAllText(IO.Path.Combine(Root, "stubs/SqlServer/SampleData.sql")).Replace("__POSMAC__", MAC()))
         If Server IsNot Nothing Then Dispose()
-        Dim DataFile = IO.Path.GetTempFileName()
+        DataFile = IO.Path.GetTempFileName()
         IO.File.Delete(DataFile)
         Server = Process.Start(New ProcessStartInfo("mono", "SqlServer.exe --data " & DataFile & " " & IO.Path.Combine(Root, "src/Database/GamePOS.sql") & " " & Sample) With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory})

@@ -91,9 +91,14 @@ Public Class TicketsTests
     End Sub
 
     <Fact>
-    Public Sub ClubbedCardSalePrintsOneReceiptWithABarcode()
+    Public Sub ClubbedCardAndCashSalesPrintOneReceiptWithABarcode()
         SplashFrm.TicketClubbed = True
         SplashFrm.QRorBar = "False"
+        ' Another POS logs a ticket right after tickets 1 and 6 of this one.
+        Using Db As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Database.DataFile)
+            Db.Open()
+            Call New Mono.Data.Sqlite.SqliteCommand("create trigger AnotherPOS after insert on tbl_LogsGameTicketTrans when new.dbID in (1, 6) begin insert into tbl_LogsGameTicketTrans (dbTicketName) values ('another POS'); end", Db).ExecuteNonQuery()
+        End Using
         TapGameCard("04A1B2C3")
         Pick(Tickets.Item01, Tickets.btnQty1)
         Pick(Tickets.Item02, Tickets.btnQty3)
@@ -103,8 +108,11 @@ Public Class TicketsTests
                               End Sub)
         Assert.Contains("4/4 Tickets Issued Successfully", Messages)
         Assert.Equal("250", Value("select dbActualCost from tbl_Card where dbRFID = '04A1B2C3'"))
-        Assert.Equal({"CARD", "Lorrolix.PK-1-4|", "Bumper Cars         |100   |1  |100", "Carousel            |50    |3  |150", "TOTAL SALES: 250", "Card Balance Rs. 250"}, LastPrint().Where(Function(l, i) i = 0 Or i > 3).Take(6))
-        Assert.Equal("Lorrolix.PK-1-4|", Barcode(Pages.Single()))
+        Assert.Equal({"CARD", "Lorrolix.PK-1-1|3-5|", "Bumper Cars         |100   |1  |100", "Carousel            |50    |3  |150", "TOTAL SALES: 250", "Card Balance Rs. 250"}, LastPrint().Where(Function(l, i) i = 0 Or i > 3).Take(6))
+        Assert.Equal("Lorrolix.PK-1-1|3-5|", Barcode(Pages.Single()))
+        Pick(Tickets.Item02, Tickets.btnQty3)
+        NewPrints(Sub() Tickets.btnCashSales.PerformClick())
+        Assert.Equal({"CASH", "Lorrolix.PK-6-6|8-9|", "Carousel            |50    |3  |150"}, LastPrint().Where(Function(l, i) i = 0 Or i > 2).Take(3))
     End Sub
 
     <Fact>
@@ -122,6 +130,12 @@ Public Class TicketsTests
         Assert.False(Tickets.tmrDBWrite.Enabled)
         Assert.Equal("", SplashFrm.RFIDIDWRITE)
         Assert.Equal("500", Value("select dbActualCost from tbl_Card where dbRFID = '04A1B2C3'"))
+        ' F2 answers No as the button does.
+        Dim Question As New PopupBtnFrm
+        Question.Show()
+        SplashFrm.RFIDIDWRITE = "04A1B2C3"
+        Key(Question, Keys.F2)
+        Assert.Equal({"", "3"}, {SplashFrm.RFIDIDWRITE, SplashFrm.RFIDWRITESTATUS.ToString})
     End Sub
 
     <Fact>
@@ -144,16 +158,34 @@ Public Class TicketsTests
         Tickets.btnVoucher.PerformClick()
         Assert.Contains("Invalid Voucher", Messages)
         Answers.Enqueue("ONCE10")
-        Answers.Enqueue("Birthday")
+        Answers.Enqueue("Ali's birthday")
         Tickets.btnVoucher.PerformClick()
         Assert.Contains("Voucher Valid", Messages)
         Assert.Equal("Rs.90", Tickets.lblPrice01.Text)
         Pick(Tickets.Item01, Tickets.btnQty1)
         NewPrints(Sub() Tickets.btnCashSales.PerformClick())
-        Assert.Equal("ONCE10|Birthday-Tickets Sold-1-Bumper Cars-|Voucher Used|90", Value("select dbVoucher, dbUsageRemarks, dbRemarks, dbAmount from tbl_LogsVoucherBonus where dbPOSID = @p0", SplashFrm.POSID))
+        Assert.Equal("ONCE10|Ali's birthday-Tickets Sold-1-Bumper Cars-|Voucher Used|90", Value("select dbVoucher, dbUsageRemarks, dbRemarks, dbAmount from tbl_LogsVoucherBonus where dbPOSID = @p0", SplashFrm.POSID))
         Assert.Equal("Tickets Sold-Bumper Cars-Voucher Discount|90", Value("select dbRemarks, dbValue from tbl_LogsGameTicket"))
         Assert.Equal({"0", "0", ""}, GetVoucher("ONCE10"))
         Assert.Equal("Rs.100", Tickets.lblPrice01.Text)
+    End Sub
+
+    <Fact>
+    Public Sub VoucherOnACardSaleIsUsedWhenTheCardIsTapped()
+        Answers.Enqueue("ALWAYS20")
+        Answers.Enqueue("Ali's birthday")
+        Tickets.btnVoucher.PerformClick()
+        TapGameCard("04A1B2C3")
+        Pick(Tickets.Item01, Tickets.btnQty1)
+        NewPrints(Sub()
+                      Tickets.btnCardSale.PerformClick()
+                      ' The card comes a moment later.
+                      Pump(1000)
+                      Tap("04A1B2C3")
+                  End Sub)
+        Assert.Contains("1/1 Tickets Issued Successfully", Messages)
+        Assert.Equal("420|Tickets Sold-Bumper Cars-Voucher Discount", Value("select c.dbActualCost, l.dbRemarks from tbl_Card c, tbl_LogsCard l where c.dbRFID = '04A1B2C3'"))
+        Assert.Equal("ALWAYS20|Ali's birthday-Tickets Sold-1-Bumper Cars-04A1B2C3|80", Value("select dbVoucher, dbUsageRemarks, dbAmount from tbl_LogsVoucherBonus"))
     End Sub
 
     <Fact>
@@ -177,6 +209,12 @@ Public Class TicketsTests
         Tickets.btnReprintTicket.PerformClick()
         Assert.Contains("You have attempted Re-Print(s) 03 Times", Messages)
         Assert.Equal("3", Value("select COUNT(*) from tbl_LogsReprint"))
+        ' With the receipt gone, a reprint says that it failed, and the button stays.
+        Key(Tickets, Keys.F9)
+        Answers.Enqueue("4321")
+        Tickets.btnReprintTicket.PerformClick()
+        Assert.Contains(Messages, Function(m) m.StartsWith("Reprint Failed"))
+        Assert.True(Tickets.btnReprintTicket.Visible)
     End Sub
 
     <Fact>
@@ -191,6 +229,11 @@ Public Class TicketsTests
         Assert.True(WaitFor(Function() Report.GVReport.Rows.Count = 2))
         Assert.Equal({"Date", "Remarks", "Value", "Balance"}, Report.GVReport.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
         Assert.Equal("Tickets Sold-Go Karts|50|450", Cells(Report.GVReport, 0).Split({"|"c}, 2)(1))
+        ' Asked again for another card while it is open, it shows that card's log.
+        TapGameCard("04D5E6F7")
+        Tickets.btnShowReport.PerformClick()
+        Report = Open(Of ReportsPopup)()
+        Assert.True(WaitFor(Function() Report.GVReport.Rows.Count = 1))
     End Sub
 
     <Fact>

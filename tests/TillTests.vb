@@ -58,8 +58,19 @@ Public Class TillTests
     <Fact>
     Public Sub ManualLoginOpensTheTillWithF1()
         Dim TillOpen = Start()
-        TillOpen.txtOpeningBalance.Text = "75"
-        Key(TillOpen, Keys.F1)
+        ' The box is cleared, then typed into.
+        TillOpen.txtOpeningBalance.Text = ""
+        TillOpen.txtOpeningBalance.SelectedText = "75"
+        ' A slow database: another connection holds the write lock for a second while the till opens.
+        Using Other As New Data.SqlClient.SqlConnection(GetType(CoreFunctions).GetMethod("ConnectionString", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing))
+            Other.Open()
+            Dim Lock = Other.BeginTransaction()
+            Call New Data.SqlClient.SqlCommand("insert into tbl_Customers (dbName) values ('another POS')", Other, Lock).ExecuteNonQuery()
+            Threading.Tasks.Task.Delay(1000).ContinueWith(Sub(t) Lock.Rollback())
+            Key(TillOpen, Keys.F1)
+        End Using
+        Pump(1000)
+        Assert.DoesNotContain("Invalid Card Please Try Again", Messages)
         Assert.True(Open(Of MainFrm)().Visible)
         Assert.Equal("75|" & Database.MAC(), Value("select dbOpeningBalance, dbOpenedBy from tbl_Till"))
         Assert.Equal("NO USER CARD", SplashFrm.UserID)
@@ -93,14 +104,19 @@ Public Class TillTests
         Dim TillClose = Open(Of TillCloseFrm)()
         Assert.Equal("140", TillClose.txtExpectedBalance.Text)
         TillClose.txtClosingBalance.Text = ""
+        Key(TillClose, Keys.F1)
+        Assert.Contains("Please Enter Closing Balance", Messages)
+        Assert.Null(Value("select dbID from tbl_Till where dbCloseTime is not null"))
+        Messages.Clear()
         Tap("A1B2C3D4")
         Assert.Contains("Please Enter Closing Balance", Messages)
         Assert.NotNull(Open(Of TillCloseFrm)())
+        ' The same card, swiped again once the balance is in, closes the till.
         TillClose.txtClosingBalance.Text = "135"
-        Tap("B5C6D7E8")
+        Tap("A1B2C3D4")
         Assert.True(WaitFor(Function() Open(Of TillOpenFrm)() IsNot Nothing))
         Assert.Null(Open(Of TillCloseFrm)())
-        Assert.Equal("140|135|B5C6D7E8", Value("select dbExpectedBalance, dbClosingBalance, dbClosedBy from tbl_Till where dbCloseTime is not null"))
+        Assert.Equal("140|135|A1B2C3D4", Value("select dbExpectedBalance, dbClosingBalance, dbClosedBy from tbl_Till where dbCloseTime is not null"))
     End Sub
 
     <Fact>
@@ -109,7 +125,7 @@ Public Class TillTests
         For Each Amount In {50, 30}
             CoreFunctions.Execute("insert into tbl_TransPOS (dbPOSID, dbUserID, dbTillOpen, dbTransaction) values (@p0, 'Ali Cashier', '0', @p1)", SplashFrm.POSID, Amount)
         Next
-        For Each Remarks In {"New Card Issue-GC-0003", "Tickets Sold-Carousel", "Tickets Sold-Carousel", "Tickets Sold-Go Karts"}
+        For Each Remarks In {"New Card Issue-GC-0003", "Voucher New Card Issue-GC-0004", "Tickets Sold-Carousel", "Tickets Sold-Carousel", "Tickets Sold-Go Karts"}
             CoreFunctions.Execute("insert into tbl_LogsCard (dbRFID, dbRemarks, dbValue, dbPOSID) values ('04A1B2C3', @p0, 50, @p1)", Remarks, SplashFrm.POSID)
         Next
         CoreFunctions.Execute("insert into tbl_LogsGameTicket (dbName, dbRemarks, dbValue, dbPOSID) values ('Carousel', 'Tickets Sold-Carousel', 50, 'another POS')")
@@ -119,7 +135,7 @@ Public Class TillTests
         Dim Text = PdfText(Pages.Single())
         Assert.Matches("POS Sale:\s+Rs\. 80\b", Text)
         Assert.Matches("TRANSACTIONS:\s+2\b", Text)
-        Assert.Matches("CARDS SOLD:\s+1\b", Text)
+        Assert.Matches("CARDS SOLD:\s+2\b", Text)
         Assert.Matches("TICKETS SOLD:\s+3\b", Text)
         Assert.Contains("Ticket Counter 1", Text)
     End Sub
