@@ -1,10 +1,10 @@
 Public Class TillCloseFrm
     Public Shared BGWRunning As Integer
     Private RFIDScanned As String = ""
-    Private Sub LoginFrm_Closed(sender As Object, e As EventArgs) Handles Me.FormClosed
+    Private Sub TillCloseFrm_Closed(sender As Object, e As EventArgs) Handles Me.FormClosed
         BGWRunning = 0
     End Sub
-    Private Sub LoginFrm_Closing(sender As Object, e As EventArgs) Handles Me.FormClosing
+    Private Sub TillCloseFrm_Closing(sender As Object, e As EventArgs) Handles Me.FormClosing
         SplashFrm.RFIDID = ""
         SplashFrm.RFIDBLOCKDATA = ""
 
@@ -16,7 +16,7 @@ Public Class TillCloseFrm
         ' Every close, whether by card or by F1, returns to TillOpenFrm.
         TillOpenFrm.Show()
     End Sub
-    Private Sub LoginFrm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub TillCloseFrm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Width = 445
         Me.Height = 262
         roundCorners(Me)
@@ -80,7 +80,7 @@ Public Class TillCloseFrm
             End If
         Loop
     End Sub
-    Private Sub BGWNFCReaderWriter_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles BGWRFIDChangeDetector.ProgressChanged
+    Private Sub BGWRFIDChangeDetector_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles BGWRFIDChangeDetector.ProgressChanged
         ' This runs on the UI thread, and setting the text raises txtRFIDID_TextChanged, which
         ' validates the card and closes the till.
         txtRFIDID.Text = RFIDScanned
@@ -190,11 +190,11 @@ Public Class TillCloseFrm
         YPosition = YPosition + 15
         e.Graphics.DrawString(("POS Name: " & vbTab & SplashFrm.POSName), New Font("Arial", 9), Brushes.Black, (x1), YPosition)
         YPosition = YPosition + 25
-        e.Graphics.DrawString(("     TRANSACTIONS: " & vbTab & NoOfTransactions.ToString), New Font("Arial", 14), Brushes.Black, (x1), YPosition)
+        e.Graphics.DrawString(("     TRANSACTIONS: " & vbTab & NoOfTransactions), New Font("Arial", 14), Brushes.Black, (x1), YPosition)
         YPosition = YPosition + 25
-        e.Graphics.DrawString(("     CARDS SOLD: " & vbTab & NewCardIssue.ToString), New Font("Arial", 14), Brushes.Black, (x1), YPosition)
+        e.Graphics.DrawString(("     CARDS SOLD: " & vbTab & NewCardIssue), New Font("Arial", 14), Brushes.Black, (x1), YPosition)
         YPosition = YPosition + 25
-        e.Graphics.DrawString(("     TICKETS SOLD: " & vbTab & TicketsIssued.ToString), New Font("Arial", 14), Brushes.Black, (x1), YPosition)
+        e.Graphics.DrawString(("     TICKETS SOLD: " & vbTab & TicketsIssued), New Font("Arial", 14), Brushes.Black, (x1), YPosition)
         YPosition = YPosition + 25
         e.Graphics.DrawLine(New Pen(Color.Black, 2), x1, YPosition, Width, YPosition)
         YPosition = YPosition + 2

@@ -3,33 +3,33 @@ Public Class TillOpenFrm
     ''' <summary>
     ''' "0" at close means the till was not opened, so SplashFrm is shown again.
     ''' </summary>
-    Dim MainFromLoading As String = 0
+    Dim MainFrmLoading As String = 0
     Public Shared BGWRunning As Integer
 
     Private RFIDScanned As String = ""
 
-    Private Sub LoginFrm_Closed(sender As Object, e As EventArgs) Handles Me.FormClosed
+    Private Sub TillOpenFrm_Closed(sender As Object, e As EventArgs) Handles Me.FormClosed
         BGWRunning = 0
     End Sub
 
-    Private Sub LoginFrm_Closing(sender As Object, e As EventArgs) Handles Me.FormClosing
+    Private Sub TillOpenFrm_Closing(sender As Object, e As EventArgs) Handles Me.FormClosing
         SplashFrm.RFIDID = ""
         SplashFrm.RFIDBLOCKDATA = ""
         BGWRunning = 0
         If BGWRFIDChangeDetector.IsBusy = True Then
             BGWRFIDChangeDetector.CancelAsync()
         End If
-        If MainFromLoading = "0" Then
+        If MainFrmLoading = "0" Then
             SplashFrm.Show()
         End If
     End Sub
 
-    Private Sub LoginFrm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub TillOpenFrm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Width = 445
         Me.Height = 262
         CoreFunctions.roundCorners(Me)
         txtOpeningBalance.Text = "0"
-        MainFromLoading = 0
+        MainFrmLoading = 0
         BGWRunning = 1
         BGWRFIDChangeDetector.RunWorkerAsync()
         txtOpeningBalance.Focus()
@@ -55,7 +55,7 @@ Public Class TillOpenFrm
             SplashFrm.SystemID = "0"
             SplashFrm.UserID = "NO USER CARD"
             ' Set before Close so FormClosing does not reopen SplashFrm.
-            MainFromLoading = 1
+            MainFrmLoading = 1
             MainFrm.Show()
             Me.Close()
         End If
@@ -83,7 +83,7 @@ Public Class TillOpenFrm
     ''' <summary>
     ''' Runs on the UI thread; setting txtRFIDID starts the login in txtRFIDID_TextChanged.
     ''' </summary>
-    Private Sub BGWNFCReaderWriter_ProgressChanged(sender As Object, e As ProgressChangedEventArgs) Handles BGWRFIDChangeDetector.ProgressChanged
+    Private Sub BGWRFIDChangeDetector_ProgressChanged(sender As Object, e As ProgressChangedEventArgs) Handles BGWRFIDChangeDetector.ProgressChanged
         txtRFIDID.Text = RFIDScanned
         SplashFrm.RFIDID = ""
     End Sub
@@ -116,7 +116,7 @@ Public Class TillOpenFrm
             End If
             SplashFrm.RFIDID = ""
             SplashFrm.RFIDBLOCKDATA = ""
-            MainFromLoading = 1
+            MainFrmLoading = 1
 
             MainFrm.Show()
             Me.Close()

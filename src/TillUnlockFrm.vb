@@ -7,11 +7,11 @@ Public Class TillUnlockFrm
     Public Shared BGWRunning As Integer
     Private RFIDScanned As String = ""
 
-    Private Sub LoginFrm_Closed(sender As Object, e As System.EventArgs) Handles Me.FormClosed
+    Private Sub TillUnlockFrm_Closed(sender As Object, e As System.EventArgs) Handles Me.FormClosed
         BGWRunning = 0
     End Sub
 
-    Private Sub LoginFrm_Closing(sender As Object, e As System.EventArgs) Handles Me.FormClosing
+    Private Sub TillUnlockFrm_Closing(sender As Object, e As System.EventArgs) Handles Me.FormClosing
         ' This clears the shared swipe so the next screen does not pick up this card.
         SplashFrm.RFIDID = ""
         SplashFrm.RFIDBLOCKDATA = ""
@@ -21,7 +21,7 @@ Public Class TillUnlockFrm
         End If
     End Sub
 
-    Private Sub LoginFrm_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
+    Private Sub TillUnlockFrm_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         Me.Width = 445
         Me.Height = 262
         roundCorners(Me)
@@ -75,7 +75,7 @@ Public Class TillUnlockFrm
         End While
     End Sub
 
-    Private Sub BGWNFCReaderWriter_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BGWRFIDChangeDetector.ProgressChanged
+    Private Sub BGWRFIDChangeDetector_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BGWRFIDChangeDetector.ProgressChanged
         txtRFIDID.Text = RFIDScanned
         ' Clearing consumes the swipe so the same read is not handled twice.
         SplashFrm.RFIDID = ""
