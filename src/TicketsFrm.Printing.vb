@@ -34,7 +34,7 @@ Partial Public Class TicketsFrm
         e.Graphics.DrawString(MyDataToPrint1, New Font("Arial", 12), Brushes.Black, 0, line + 10)
         e.Graphics.DrawString("Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm"), New Font("Arial", 10), Brushes.Black, 0, line + 100)
         ' LastPrint.txt is only appended to, never cleared here, so it grows with every print.
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm") + Environment.NewLine)
+        File.AppendAllText(Application.StartupPath & "\LastPrint.txt", "Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm") + Environment.NewLine)
 
         Dim Now_In_Days As Integer = CoreFunctions.CorrectedNow.DayOfYear
         Dim DaysInYear As Integer
@@ -55,17 +55,17 @@ Partial Public Class TicketsFrm
         ' and the ticket number. NowValue 14 on a Thursday gives "144" followed by POSID. In the
         ' first days of the year NowValue rounds to 0, and "#" prints 0 as nothing, so the code is
         ' one character shorter.
-        e.Graphics.DrawString("Code: " & Format(NowValue, "#") & CInt(CoreFunctions.CorrectedNow.DayOfWeek).ToString("d") & SplashFrm.POSID & "-" & txtTickets.ToString() & "-" & TicketNo.ToString(), New Font("Arial", 10), Brushes.Black, 0, line + 115)
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Code: " & Format(NowValue, "#") & CInt(CoreFunctions.CorrectedNow.DayOfWeek).ToString("d") & SplashFrm.POSID & "-" & txtTickets.ToString() & "-" & TicketNo.ToString() + Environment.NewLine)
+        e.Graphics.DrawString("Code: " & Format(NowValue, "#") & CoreFunctions.CorrectedNow.DayOfWeek.ToString("d") & SplashFrm.POSID & "-" & RideTickets & "-" & TicketNo, New Font("Arial", 10), Brushes.Black, 0, line + 115)
+        File.AppendAllText(Application.StartupPath & "\LastPrint.txt", "Code: " & Format(NowValue, "#") & CoreFunctions.CorrectedNow.DayOfWeek.ToString("d") & SplashFrm.POSID & "-" & RideTickets & "-" & TicketNo + Environment.NewLine)
 
         ' There is no card serial row on a cash ticket, so the following rows move up 15 and the
         ' gap at y = 130 closes.
         line = line - 15
 
-        e.Graphics.DrawString("Ticket: " & cmbRide.ToString(), New Font("Arial", 12), Brushes.Black, 0, line + 145)
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Ticket: " & cmbRide.ToString() + Environment.NewLine)
-        e.Graphics.DrawString("Ticket Value: " & lblRideValue.ToString(), New Font("Arial", 10), Brushes.Black, 0, line + 165)
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Ticket Value: " & lblRideValue.ToString() + Environment.NewLine)
+        e.Graphics.DrawString("Ticket: " & RideName, New Font("Arial", 12), Brushes.Black, 0, line + 145)
+        File.AppendAllText(Application.StartupPath & "\LastPrint.txt", "Ticket: " & RideName + Environment.NewLine)
+        e.Graphics.DrawString("Ticket Value: " & RideValue, New Font("Arial", 10), Brushes.Black, 0, line + 165)
+        File.AppendAllText(Application.StartupPath & "\LastPrint.txt", "Ticket Value: " & RideValue + Environment.NewLine)
         If SplashFrm.QRorBar = "True" Then
             ' The payload keeps only the text after the first "-" of QRTicketNo. If there is no
             ' "-", IndexOf returns -1 and the whole string is used. The QR code is 100 wide at x =
@@ -74,7 +74,7 @@ Partial Public Class TicketsFrm
         Else
             e.Graphics.DrawImage(QRBarGenerator("BAR", "Lorrolix.PK-" + QRTicketNo.Substring(QRTicketNo.IndexOf("-") + 1, QRTicketNo.Length - QRTicketNo.IndexOf("-") - 1)), 20, line + 180, 200, 100)
         End If
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Lorrolix.PK-" + QRTicketNo.Substring(QRTicketNo.IndexOf("-") + 1, QRTicketNo.Length - QRTicketNo.IndexOf("-") - 1) + Environment.NewLine)
+        File.AppendAllText(Application.StartupPath & "\LastPrint.txt", "Lorrolix.PK-" + QRTicketNo.Substring(QRTicketNo.IndexOf("-") + 1, QRTicketNo.Length - QRTicketNo.IndexOf("-") - 1) + Environment.NewLine)
 
         Dim MyStreamReader As New StreamReader(Application.StartupPath & "\PrintFooter.txt")
         MyDataToPrint1 = MyStreamReader.ReadToEnd()
@@ -95,7 +95,7 @@ Partial Public Class TicketsFrm
 
         e.Graphics.DrawString(MyDataToPrint1, New Font("Arial", 12), Brushes.Black, 0, line + 10)
         e.Graphics.DrawString("Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm"), New Font("Arial", 10), Brushes.Black, 0, line + 100)
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm") + Environment.NewLine)
+        File.AppendAllText(Application.StartupPath & "\LastPrint.txt", "Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm") + Environment.NewLine)
 
         Dim Now_In_Days As Integer = CoreFunctions.CorrectedNow.DayOfYear
         Dim DaysInYear As Integer
@@ -110,23 +110,23 @@ Partial Public Class TicketsFrm
         Dim NowValue As Integer = (Now_In_Days / DaysInYear) * WeeksInYear
 
 
-        e.Graphics.DrawString("Code: " & Format(NowValue, "#") & CInt(CoreFunctions.CorrectedNow.DayOfWeek).ToString("d") & SplashFrm.POSID & "-" & txtTickets.ToString() & "-" & TicketNo.ToString(), New Font("Arial", 10), Brushes.Black, 0, line + 115)
+        e.Graphics.DrawString("Code: " & Format(NowValue, "#") & CoreFunctions.CorrectedNow.DayOfWeek.ToString("d") & SplashFrm.POSID & "-" & RideTickets & "-" & TicketNo, New Font("Arial", 10), Brushes.Black, 0, line + 115)
 
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Code: " & Format(NowValue, "#") & CInt(CoreFunctions.CorrectedNow.DayOfWeek).ToString("d") & SplashFrm.POSID & "-" & txtTickets.ToString() & "-" & TicketNo.ToString() + Environment.NewLine)
+        File.AppendAllText(Application.StartupPath & "\LastPrint.txt", "Code: " & Format(NowValue, "#") & CoreFunctions.CorrectedNow.DayOfWeek.ToString("d") & SplashFrm.POSID & "-" & RideTickets & "-" & TicketNo + Environment.NewLine)
 
         ' The serial fills y = 130, the row that the cash layouts leave out.
         e.Graphics.DrawString("Card Serial# " & txtSerial.Text, New Font("Arial", 10), Brushes.Black, 0, line + 130)
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Card Serial# " & txtSerial.Text + Environment.NewLine)
+        File.AppendAllText(Application.StartupPath & "\LastPrint.txt", "Card Serial# " & txtSerial.Text + Environment.NewLine)
 
         ' Runs of consecutive ticket numbers are packed into "low-high|" ranges so the code stays
         ' short. For example, "A-5|A-6|A-7|A-9|A-10" gives "5-7|9-10|", and "A-5|A-7|A-8" gives
         ' "5-5|7-8|". Everything after the first "-" must parse as Int32, or Convert.ToInt32
         ' throws FormatException.
-        Dim AD As String() = ClubbedTicketParametersQR.Split("|"c)
+        Dim QRTicketNos As String() = ClubbedTicketParametersQR.Split("|"c)
         Dim low As Integer = 0
         Dim high As Integer = 0
-        Dim index As String = ""
-        For Each elem As String In AD
+        Dim TicketRanges As String = ""
+        For Each elem As String In QRTicketNos
             If elem.Length > 0 Then
                 If low = 0 Then
                     low = Convert.ToInt32(elem.Substring(elem.IndexOf("-") + 1, elem.Length - elem.IndexOf("-") - 1))
@@ -136,7 +136,7 @@ Partial Public Class TicketsFrm
                     high = Convert.ToInt32(elem.Substring(elem.IndexOf("-") + 1, elem.Length - elem.IndexOf("-") - 1))
                 Else
                     If Not Convert.ToInt32(elem.Substring(elem.IndexOf("-") + 1, elem.Length - elem.IndexOf("-") - 1)) = low Then
-                        index = index + low.ToString + "-" + high.ToString + "|"
+                        TicketRanges = TicketRanges + low.ToString + "-" + high.ToString + "|"
                         low = Convert.ToInt32(elem.Substring(elem.IndexOf("-") + 1, elem.Length - elem.IndexOf("-") - 1))
                         high = low
                     End If
@@ -145,18 +145,17 @@ Partial Public Class TicketsFrm
         Next
 
         ' The last open range is never closed inside the loop, so it is appended here.
-        index = index + low.ToString + "-" + high.ToString + "|"
+        TicketRanges = TicketRanges + low.ToString + "-" + high.ToString + "|"
         If SplashFrm.QRorBar = "True" Then
-            e.Graphics.DrawImage(QRBarGenerator("QR", "Lorrolix.PK-" + index), 60, line + 140, 100, 100)
+            e.Graphics.DrawImage(QRBarGenerator("QR", "Lorrolix.PK-" + TicketRanges), 60, line + 140, 100, 100)
         Else
-            e.Graphics.DrawImage(QRBarGenerator("BAR", "Lorrolix.PK-" + index), 20, line + 140, 200, 100)
+            e.Graphics.DrawImage(QRBarGenerator("BAR", "Lorrolix.PK-" + TicketRanges), 20, line + 140, 200, 100)
         End If
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Lorrolix.PK-" + index + Environment.NewLine)
-        Dim ExtTicketData() As String = {cmbRide.ToString(), lblRideValue.ToString(), txtTickets.ToString(), txtTotal.ToString()}
+        File.AppendAllText(Application.StartupPath & "\LastPrint.txt", "Lorrolix.PK-" + TicketRanges + Environment.NewLine)
 
         Dim LineCount As Integer = 245
 
-        'Pritning extra Tickets
+        'Printing extra Tickets
         e.Graphics.DrawString("     ITEM          PRICE QTY TOTAL", New Font("Courier New", 10, FontStyle.Bold), Brushes.Black, 0, LineCount + line)
         ' Courier New is monospaced, so padding each field to a fixed width keeps the columns
         ' under the header.
@@ -190,27 +189,27 @@ Partial Public Class TicketsFrm
             If CDbl(Qty) > 0 Then
                 e.Graphics.DrawString(Item + " " + Rate + " " + Qty + " " + Row(3).ToString(), New Font("Courier New", 9, FontStyle.Bold), Brushes.Black, 0, LineCount + line)
             End If
-            File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", Item + "|" + Rate + "|" + Qty + "|" + Row(3).ToString() + Environment.NewLine)
+            File.AppendAllText(Application.StartupPath & "\LastPrint.txt", Item + "|" + Rate + "|" + Qty + "|" + Row(3).ToString() + Environment.NewLine)
         Next
 
         ' The amount is taken from the button caption with its "Total: " label removed.
-        Dim lblTotal As String = lblTotalAmount.Text.Replace("Total: ", "")
+        Dim TotalSales As String = lblTotalAmount.Text.Replace("Total: ", "")
         LineCount = LineCount + 15
 
 
-        e.Graphics.DrawString("TOTAL SALES: " & lblTotal, New Font("Courier New", 9, FontStyle.Bold), Brushes.Black, 0, LineCount + line)
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "TOTAL SALES: " & lblTotal + Environment.NewLine)
+        e.Graphics.DrawString("TOTAL SALES: " & TotalSales, New Font("Courier New", 9, FontStyle.Bold), Brushes.Black, 0, LineCount + line)
+        File.AppendAllText(Application.StartupPath & "\LastPrint.txt", "TOTAL SALES: " & TotalSales + Environment.NewLine)
 
         ' The card balance lands 30 below the total line: 15 here and 15 more below.
         line = LineCount + 15
 
         line = line + 15
         e.Graphics.DrawString("Card Balance Rs. " & txtNewBalance.Text, New Font("Arial", 10), Brushes.Black, 0, line)
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Card Balance Rs. " & txtNewBalance.Text + Environment.NewLine)
+        File.AppendAllText(Application.StartupPath & "\LastPrint.txt", "Card Balance Rs. " & txtNewBalance.Text + Environment.NewLine)
 
         line = line + 15
         e.Graphics.DrawString("Card Bonus# " & txtNewBonus.Text, New Font("Arial", 10), Brushes.Black, 0, line)
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Card Bonus# " & txtNewBonus.Text + Environment.NewLine)
+        File.AppendAllText(Application.StartupPath & "\LastPrint.txt", "Card Bonus# " & txtNewBonus.Text + Environment.NewLine)
 
         ' Leaves a 30-unit gap before the footer text.
         line = line + 30
@@ -235,7 +234,7 @@ Partial Public Class TicketsFrm
 
         e.Graphics.DrawString(MyDataToPrint1, New Font("Arial", 12), Brushes.Black, 0, line + 10)
         e.Graphics.DrawString("Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm"), New Font("Arial", 10), Brushes.Black, 0, line + 100)
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm") + Environment.NewLine)
+        File.AppendAllText(Application.StartupPath & "\LastPrint.txt", "Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm") + Environment.NewLine)
 
         Dim Now_In_Days As Integer = CoreFunctions.CorrectedNow.DayOfYear
         Dim DaysInYear As Integer
@@ -250,17 +249,17 @@ Partial Public Class TicketsFrm
         Dim NowValue As Integer = (Now_In_Days / DaysInYear) * WeeksInYear
 
 
-        e.Graphics.DrawString("Code: " & Format(NowValue, "#") & CInt(CoreFunctions.CorrectedNow.DayOfWeek).ToString("d") & SplashFrm.POSID & "-" & txtTickets.ToString() & "-" & TicketNo.ToString(), New Font("Arial", 10), Brushes.Black, 0, line + 115)
+        e.Graphics.DrawString("Code: " & Format(NowValue, "#") & CoreFunctions.CorrectedNow.DayOfWeek.ToString("d") & SplashFrm.POSID & "-" & RideTickets & "-" & TicketNo, New Font("Arial", 10), Brushes.Black, 0, line + 115)
 
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Code: " & Format(NowValue, "#") & CInt(CoreFunctions.CorrectedNow.DayOfWeek).ToString("d") & SplashFrm.POSID & "-" & txtTickets.ToString() & "-" & TicketNo.ToString() + Environment.NewLine)
+        File.AppendAllText(Application.StartupPath & "\LastPrint.txt", "Code: " & Format(NowValue, "#") & CoreFunctions.CorrectedNow.DayOfWeek.ToString("d") & SplashFrm.POSID & "-" & RideTickets & "-" & TicketNo + Environment.NewLine)
 
         ' This packs the ticket numbers into ranges the same way as the card receipt. For example,
         ' "A-5|A-6|A-7|A-9|A-10" gives "5-7|9-10|".
-        Dim AD As String() = ClubbedTicketParametersQR.Split("|"c)
+        Dim QRTicketNos As String() = ClubbedTicketParametersQR.Split("|"c)
         Dim low As Integer = 0
         Dim high As Integer = 0
-        Dim index As String = ""
-        For Each elem As String In AD
+        Dim TicketRanges As String = ""
+        For Each elem As String In QRTicketNos
             If elem.Length > 0 Then
                 If low = 0 Then
                     low = Convert.ToInt32(elem.Substring(elem.IndexOf("-") + 1, elem.Length - elem.IndexOf("-") - 1))
@@ -270,7 +269,7 @@ Partial Public Class TicketsFrm
                     high = Convert.ToInt32(elem.Substring(elem.IndexOf("-") + 1, elem.Length - elem.IndexOf("-") - 1))
                 Else
                     If Not Convert.ToInt32(elem.Substring(elem.IndexOf("-") + 1, elem.Length - elem.IndexOf("-") - 1)) = low Then
-                        index = index + low.ToString + "-" + high.ToString + "|"
+                        TicketRanges = TicketRanges + low.ToString + "-" + high.ToString + "|"
                         low = Convert.ToInt32(elem.Substring(elem.IndexOf("-") + 1, elem.Length - elem.IndexOf("-") - 1))
                         high = low
                     End If
@@ -279,19 +278,18 @@ Partial Public Class TicketsFrm
         Next
 
         ' The last open range is never closed inside the loop, so it is appended here.
-        index = index + low.ToString + "-" + high.ToString + "|"
+        TicketRanges = TicketRanges + low.ToString + "-" + high.ToString + "|"
         If SplashFrm.QRorBar = "True" Then
-            e.Graphics.DrawImage(QRBarGenerator("QR", "Lorrolix.PK-" + index), 60, line + 140, 100, 100)
+            e.Graphics.DrawImage(QRBarGenerator("QR", "Lorrolix.PK-" + TicketRanges), 60, line + 140, 100, 100)
         Else
-            e.Graphics.DrawImage(QRBarGenerator("BAR", "Lorrolix.PK-" + index), 20, line + 140, 200, 100)
+            e.Graphics.DrawImage(QRBarGenerator("BAR", "Lorrolix.PK-" + TicketRanges), 20, line + 140, 200, 100)
         End If
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "Lorrolix.PK-" + index + Environment.NewLine)
+        File.AppendAllText(Application.StartupPath & "\LastPrint.txt", "Lorrolix.PK-" + TicketRanges + Environment.NewLine)
 
-        Dim ExtTicketData() As String = {cmbRide.ToString(), lblRideValue.ToString(), txtTickets.ToString(), txtTotal.ToString()}
 
         Dim LineCount As Integer = 245
 
-        'Pritning extra Tickets
+        'Printing extra Tickets
         e.Graphics.DrawString("     ITEM          PRICE QTY TOTAL", New Font("Courier New", 10, FontStyle.Bold), Brushes.Black, 0, LineCount + line)
         ' Each field is padded to a fixed width under the Courier New header. The item is cut or
         ' padded to 20 characters, the rate padded to 6 and the quantity to 3.
@@ -321,15 +319,15 @@ Partial Public Class TicketsFrm
             If CDbl(Qty) > 0 Then
                 e.Graphics.DrawString(Item + " " + Rate + " " + Qty + " " + Row(3).ToString(), New Font("Courier New", 9, FontStyle.Bold), Brushes.Black, 0, LineCount + line)
             End If
-            File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", Item + "|" + Rate + "|" + Qty + "|" + Row(3).ToString() + Environment.NewLine)
+            File.AppendAllText(Application.StartupPath & "\LastPrint.txt", Item + "|" + Rate + "|" + Qty + "|" + Row(3).ToString() + Environment.NewLine)
         Next
 
-        Dim lblTotal As String = lblTotalAmount.Text.Replace("Total: ", "")
+        Dim TotalSales As String = lblTotalAmount.Text.Replace("Total: ", "")
         LineCount = LineCount + 15
 
 
-        e.Graphics.DrawString("TOTAL SALES: " & lblTotal, New Font("Courier New", 9, FontStyle.Bold), Brushes.Black, 0, LineCount + line)
-        File.AppendAllText(Application.StartupPath.ToString & "\LastPrint.txt", "TOTAL SALES: " & lblTotal + Environment.NewLine)
+        e.Graphics.DrawString("TOTAL SALES: " & TotalSales, New Font("Courier New", 9, FontStyle.Bold), Brushes.Black, 0, LineCount + line)
+        File.AppendAllText(Application.StartupPath & "\LastPrint.txt", "TOTAL SALES: " & TotalSales + Environment.NewLine)
 
         ' With no card lines on a cash receipt, the footer follows 15 below the total.
         line = LineCount + 15

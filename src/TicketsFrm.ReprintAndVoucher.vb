@@ -9,7 +9,7 @@ Partial Public Class TicketsFrm
 
 #End Region
 
-#Region "Form Load"
+#Region "Buttons"
 
     ''' <summary>
     ''' Each category button goes back to the first item (ItemStartIndex 1) and records the category
@@ -85,7 +85,7 @@ Partial Public Class TicketsFrm
         Try
             ' The file's last write time, to the minute, identifies the receipt being reprinted. A
             ' new write time starts the repeat count again.
-            Dim lastprintTime As String = File.GetLastWriteTime(Application.StartupPath.ToString() + "\LastPrint.txt").ToString("HH:mm")
+            Dim lastprintTime As String = File.GetLastWriteTime(Application.StartupPath + "\LastPrint.txt").ToString("HH:mm")
             If SplashFrm.LastReprintTime <> lastprintTime Then
                 SplashFrm.LastReprintTime = lastprintTime
                 SplashFrm.LastReprintCount = 0
@@ -99,13 +99,13 @@ Partial Public Class TicketsFrm
             ' fails to read it and says so, until the file exists again.
             If SplashFrm.LastReprintCount > 3 Then
                 MessageBox.Show("You have attempted Re-Print(s) 03 Times", "Information")
-                File.Delete(Application.StartupPath.ToString() + "\LastPrint.txt")
+                File.Delete(Application.StartupPath + "\LastPrint.txt")
                 Exit Try
             End If
 
-            Dim TickeDataToPrint As StreamReader = New StreamReader(Application.StartupPath.ToString() + "\LastPrint.txt")
-            Dim RawDataFromPrintTicket As String = TickeDataToPrint.ReadToEnd()
-            TickeDataToPrint.Close()
+            Dim TicketDataToPrint As StreamReader = New StreamReader(Application.StartupPath + "\LastPrint.txt")
+            Dim RawDataFromPrintTicket As String = TicketDataToPrint.ReadToEnd()
+            TicketDataToPrint.Close()
             ' Split receives only the first character of NewLine (CR), so every piece after the
             ' first begins with LF. The loop below strips it.
             Dim FilteredDataFromPrint As String() = RawDataFromPrintTicket.Split(Environment.NewLine)
@@ -180,7 +180,6 @@ Partial Public Class TicketsFrm
 
                     ' Separate receipts are stored as fixed blocks after the marker: 8 lines per
                     ' card ticket, 5 per cash ticket. Each block prints as its own page.
-                    Dim iRE As Integer = 0
                     ReDim DatatoRePrint(7)
                     For i = 1 To FilteredDataFromPrint.Count - 2 Step 8
 
@@ -203,7 +202,6 @@ Partial Public Class TicketsFrm
                     Next
 
                 Else
-                    Dim iRE As Integer = 0
 
                     ReDim DatatoRePrint(4)
                     ' A file that is not a whole number of blocks runs past the end and stops in
@@ -288,7 +286,7 @@ Partial Public Class TicketsFrm
         SplashFrm.RFIDBLOCKDATA = ""
         txtRFIDID.Text = ""
         txtSerial.Text = ""
-        txtTickets = "0"
+        RideTickets = "0"
         txtNewBalance.Text = "0"
         txtNewBonus.Text = "0"
         SelectedItem = ""

@@ -1,9 +1,7 @@
 Imports System.Data.SqlClient
 Imports System.Drawing.Printing
 Imports System.IO
-Imports RawInput_dll
 Imports Spire.Barcode
-Imports Krypton.Toolkit
 Partial Public Class TicketsFrm
     Inherits System.Windows.Forms.Form
 
@@ -37,7 +35,7 @@ Partial Public Class TicketsFrm
 
         ' The item heading is at nY+245: 275 on a card ticket, where nY is 30, and 260 on a cash
         ' ticket, where nY is 15. Each item line adds 15.
-        Dim YPOS As Integer = 245 'varaible used to add line by line
+        Dim YPOS As Integer = 245 'variable used to add line by line
 
         'following line with draw string is to print heading 
         e.Graphics.DrawString("     ITEM          PRICE QTY TOTAL", New Font("Courier New", 10, System.Drawing.FontStyle.Bold), Brushes.Black, 0, nY + YPOS)
@@ -101,7 +99,7 @@ Partial Public Class TicketsFrm
         End If
 
 
-        Dim YPOS As Integer = 245 'varaible used to add line by line
+        Dim YPOS As Integer = 245 'variable used to add line by line
 
         'following line with draw string is to print heading 
         e.Graphics.DrawString("     ITEM          PRICE QTY TOTAL", New Font("Courier New", 10, System.Drawing.FontStyle.Bold), Brushes.Black, 0, nY + YPOS)
@@ -135,7 +133,7 @@ Partial Public Class TicketsFrm
 
     End Sub
 
-    Private Sub btnCardIssue_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles btnCardSale.KeyDown
+    Private Sub btnCardSale_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles btnCardSale.KeyDown
 
         ' Backspace on the sale button sends focus back to the amount box.
         If e.KeyData = Keys.Back Then
@@ -158,7 +156,7 @@ Partial Public Class TicketsFrm
 
         txtAmount.Text = 0
     End Sub
-    Private Sub btnAmt10_Click(sender As Object, e As EventArgs) Handles btnQty1.Click
+    Private Sub btnQty1_Click(sender As Object, e As EventArgs) Handles btnQty1.Click
         If SelectedItem = "" Then
             Exit Sub
         End If
@@ -175,7 +173,7 @@ Partial Public Class TicketsFrm
         txtAmount.Text = (SelectedItemPrice * SelectedItemCount)
     End Sub
 
-    Private Sub btnAmt50_Click(sender As Object, e As EventArgs) Handles btnQty3.Click
+    Private Sub btnQty3_Click(sender As Object, e As EventArgs) Handles btnQty3.Click
         If SelectedItem = "" Then
             Exit Sub
         End If
@@ -191,7 +189,7 @@ Partial Public Class TicketsFrm
         txtAmount.Text = (SelectedItemPrice * SelectedItemCount)
     End Sub
 
-    Private Sub btnAmt100_Click(sender As Object, e As EventArgs) Handles btnQty5.Click
+    Private Sub btnQty5_Click(sender As Object, e As EventArgs) Handles btnQty5.Click
         If SelectedItem = "" Then
             Exit Sub
         End If
@@ -257,7 +255,7 @@ Partial Public Class TicketsFrm
 
             ' The new balance is the balance less the sum of all amount cells. Example: 500 - 120
             ' = 380.
-            txtNewBalance.Text = Convert.ToDouble(Convert.ToDecimal(txtCurrentBalance.Text)) - TOTALAMOUNT
+            txtNewBalance.Text = Convert.ToDecimal(txtCurrentBalance.Text) - TOTALAMOUNT
             lblTotalAmount.Text = "Total: " & TOTALAMOUNT.ToString
         End If
 
@@ -285,14 +283,14 @@ Partial Public Class TicketsFrm
                 TOTALAMOUNT += row.Cells(3).Value
             Next
 
-            txtNewBalance.Text = Convert.ToDouble(Convert.ToDecimal(txtCurrentBalance.Text)) - TOTALAMOUNT
+            txtNewBalance.Text = Convert.ToDecimal(txtCurrentBalance.Text) - TOTALAMOUNT
             lblTotalAmount.Text = "Total: " & TOTALAMOUNT.ToString
         End If
 
 
     End Sub
 
-    Private Sub Item01_Paint(sender As Object, e As EventArgs) Handles lblPrice01.Click, Item01.Click, lblItemName01.Click
+    Private Sub Item01_Click(sender As Object, e As EventArgs) Handles lblPrice01.Click, Item01.Click, lblItemName01.Click
         SelectedItem = Item01.Tag
         SelectedItemPrice = lblPrice01.Tag
         SelectedItemCount = 0
@@ -309,7 +307,7 @@ Partial Public Class TicketsFrm
         Item08.BorderStyle = BorderStyle.FixedSingle
     End Sub
 
-    Private Sub Item02_Paint(sender As Object, e As EventArgs) Handles Item02.Click, lblPrice02.Click, lblItemName02.Click
+    Private Sub Item02_Click(sender As Object, e As EventArgs) Handles Item02.Click, lblPrice02.Click, lblItemName02.Click
 
         SelectedItem = Item02.Tag
         SelectedItemPrice = lblPrice02.Tag
@@ -325,7 +323,7 @@ Partial Public Class TicketsFrm
         Item08.BorderStyle = BorderStyle.FixedSingle
     End Sub
 
-    Private Sub Item03_Paint(sender As Object, e As EventArgs) Handles Item03.Click, lblPrice03.Click, lblItemName03.Click
+    Private Sub Item03_Click(sender As Object, e As EventArgs) Handles Item03.Click, lblPrice03.Click, lblItemName03.Click
         SelectedItem = Item03.Tag
         SelectedItemPrice = lblPrice03.Tag
         SelectedItemCount = 0
@@ -340,7 +338,7 @@ Partial Public Class TicketsFrm
         Item08.BorderStyle = BorderStyle.FixedSingle
     End Sub
 
-    Private Sub Item04_Paint(sender As Object, e As EventArgs) Handles Item04.Click, lblPrice04.Click, lblItemName04.Click
+    Private Sub Item04_Click(sender As Object, e As EventArgs) Handles Item04.Click, lblPrice04.Click, lblItemName04.Click
         SelectedItem = Item04.Tag
         SelectedItemPrice = lblPrice04.Tag
         SelectedItemCount = 0
@@ -355,7 +353,7 @@ Partial Public Class TicketsFrm
         Item08.BorderStyle = BorderStyle.FixedSingle
     End Sub
 
-    Private Sub Item05_Paint(sender As Object, e As EventArgs) Handles Item05.Click, lblPrice05.Click, lblItemName05.Click
+    Private Sub Item05_Click(sender As Object, e As EventArgs) Handles Item05.Click, lblPrice05.Click, lblItemName05.Click
         SelectedItem = Item05.Tag
         SelectedItemPrice = lblPrice05.Tag
         SelectedItemCount = 0
@@ -370,7 +368,7 @@ Partial Public Class TicketsFrm
         Item08.BorderStyle = BorderStyle.FixedSingle
     End Sub
 
-    Private Sub Item06_Paint(sender As Object, e As EventArgs) Handles Item06.Click, lblPrice06.Click, lblItemName06.Click
+    Private Sub Item06_Click(sender As Object, e As EventArgs) Handles Item06.Click, lblPrice06.Click, lblItemName06.Click
         SelectedItem = Item06.Tag
         SelectedItemPrice = lblPrice06.Tag
         SelectedItemCount = 0
@@ -385,7 +383,7 @@ Partial Public Class TicketsFrm
         Item08.BorderStyle = BorderStyle.FixedSingle
     End Sub
 
-    Private Sub Item07_Paint(sender As Object, e As EventArgs) Handles Item07.Click, lblPrice07.Click, lblItemName07.Click
+    Private Sub Item07_Click(sender As Object, e As EventArgs) Handles Item07.Click, lblPrice07.Click, lblItemName07.Click
         SelectedItem = Item07.Tag
         SelectedItemPrice = lblPrice07.Tag
         SelectedItemCount = 0
@@ -400,7 +398,7 @@ Partial Public Class TicketsFrm
         Item08.BorderStyle = BorderStyle.FixedSingle
     End Sub
 
-    Private Sub Item08_Paint(sender As Object, e As EventArgs) Handles Item08.Click, lblPrice08.Click, lblItemName08.Click
+    Private Sub Item08_Click(sender As Object, e As EventArgs) Handles Item08.Click, lblPrice08.Click, lblItemName08.Click
         SelectedItem = Item08.Tag
         SelectedItemPrice = lblPrice08.Tag
         SelectedItemCount = 0
@@ -493,7 +491,7 @@ Partial Public Class TicketsFrm
         If ReportsPopup.Visible Then
             ReportsPopup.Close()
         End If
-        ReportsPopup.txtRFIDID = txtRFIDID.Text
+        ReportsPopup.RFIDID = txtRFIDID.Text
         ReportsPopup.Show()
     End Sub
 

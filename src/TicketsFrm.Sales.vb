@@ -6,7 +6,7 @@ Partial Public Class TicketsFrm
     Dim ClubbedTicketParametersQR As String
     Public TicketNo As String
     Public QRTicketNo As String
-    Public cmbRide, lblRideValue, txtTickets, txtTotal As String
+    Public RideName, RideValue, RideTickets, RideTotal As String
     Dim CashSale As Boolean
     Dim Voucher As String
     Dim VoucherExpirable As String
@@ -27,23 +27,21 @@ Partial Public Class TicketsFrm
             SplashFrm.RFIDBLOCKDATA = ""
             Dim TicketsSold As Integer = 0
             Dim TotalTickets As Integer = 0
-            Dim WriteAllTextifCASH As String = "CARD"
-            File.WriteAllText(Application.StartupPath.ToString + "\LastPrint.txt", WriteAllTextifCASH & Environment.NewLine)
+            File.WriteAllText(Application.StartupPath + "\LastPrint.txt", "CARD" & Environment.NewLine)
             For Each row As DataGridViewRow In GVCurrentSales.Rows
-                cmbRide = row.Cells(0).Value.ToString
-                lblRideValue = row.Cells(1).Value.ToString
-                txtTickets = row.Cells(2).Value.ToString
-                TotalTickets = TotalTickets + (txtTickets)
-                txtTotal = row.Cells(3).Value.ToString
-                Dim Remarks As String = "Tickets Sold-" & cmbRide.ToString
+                RideName = row.Cells(0).Value.ToString
+                RideValue = row.Cells(1).Value.ToString
+                RideTickets = row.Cells(2).Value.ToString
+                TotalTickets = TotalTickets + (RideTickets)
+                RideTotal = row.Cells(3).Value.ToString
+                Dim Remarks As String = "Tickets Sold-" & RideName
                 If VoucherValid = 1 Then
-                    Remarks = "Tickets Sold-" & cmbRide.ToString & "-Voucher Discount"
+                    Remarks = "Tickets Sold-" & RideName & "-Voucher Discount"
                 End If
                 DisableAllButtons()
                 SplashFrm.NFCPause = True
 
-                Dim Tickets = 0
-                For t = 1 To CInt(txtTickets)
+                For t = 1 To CInt(RideTickets)
                     TicketNo = t.ToString
 
                     Dim NormalWriteUpdateQuery As String =
@@ -60,9 +58,8 @@ Partial Public Class TicketsFrm
                     End If
                     NormalWriteUpdateQuery = NormalWriteUpdateQuery + "insert into tbl_LogsGameTicketTrans (dbDateTime, dbTicketName, dbRFID, dbRemarks, dbTransaction, dbAmount) values(getdate(), @p7, @p4,'Normal Play','1',@p0);select CAST(scope_identity() AS int);"
                     Dim LastTicketID As String
-                    LastTicketID = CoreFunctions.ConfirmedQueryExecution_WithReturnValue(NormalWriteUpdateQuery, lblRideValue.ToString, txtNewBonus.Text, dbexpiry.ToString("yyyyMMdd"), SplashFrm.SystemID.ToString, txtRFIDID.Text, Remarks, SplashFrm.POSID, cmbRide.ToString, Voucher, VoucherRemarks & "-" & "Tickets Sold" & "-" & "1" & "-" & cmbRide.ToString & "-" & txtRFIDID.Text)
+                    LastTicketID = CoreFunctions.ConfirmedQueryExecution_WithReturnValue(NormalWriteUpdateQuery, RideValue, txtNewBonus.Text, dbexpiry.ToString("yyyyMMdd"), SplashFrm.SystemID, txtRFIDID.Text, Remarks, SplashFrm.POSID, RideName, Voucher, VoucherRemarks & "-" & "Tickets Sold" & "-" & "1" & "-" & RideName & "-" & txtRFIDID.Text)
                     If LastTicketID <> "" Then
-                        Tickets = Tickets + 1
                         TicketsSold = TicketsSold + 1
                         QRTicketNo = TicketNo & "-" & LastTicketID
                         TicketNo = TicketNo & "-" & Int(LastTicketID * Decimal.Divide(SplashFrm.BlanketCoverValue, 100)).ToString
@@ -82,7 +79,7 @@ Partial Public Class TicketsFrm
                 Next
                 If SplashFrm.TicketClubbed = True Then
                     Dim parameters() As String
-                    parameters = {cmbRide.ToString, lblRideValue.ToString, txtTickets.ToString, txtTotal.ToString}
+                    parameters = {RideName, RideValue, RideTickets, RideTotal}
                     ClubbedTicketParameters.Add(parameters)
                 End If
             Next
@@ -108,7 +105,7 @@ Partial Public Class TicketsFrm
             SplashFrm.RFIDBLOCKDATA = ""
             txtRFIDID.Text = ""
             txtSerial.Text = ""
-            txtTickets = "0"
+            RideTickets = "0"
             txtNewBalance.Text = "0"
             txtNewBonus.Text = "0"
             SelectedItem = ""
@@ -134,24 +131,21 @@ Partial Public Class TicketsFrm
             SplashFrm.RFIDBLOCKDATA = ""
             Dim TicketsSold As Integer = 0
             Dim TotalTickets As Integer = 0
-            Dim WriteAllTextifCASH As String = "CASH"
-
-            File.WriteAllText(Application.StartupPath.ToString + "\LastPrint.txt", WriteAllTextifCASH & Environment.NewLine)
+            File.WriteAllText(Application.StartupPath + "\LastPrint.txt", "CASH" & Environment.NewLine)
             For Each row As DataGridViewRow In GVCurrentSales.Rows
-                cmbRide = row.Cells(0).Value.ToString
-                lblRideValue = row.Cells(1).Value.ToString
-                txtTickets = row.Cells(2).Value.ToString
-                TotalTickets = TotalTickets + (txtTickets)
-                txtTotal = row.Cells(3).Value.ToString
-                Dim Remarks As String = "Tickets Sold-" & cmbRide.ToString
+                RideName = row.Cells(0).Value.ToString
+                RideValue = row.Cells(1).Value.ToString
+                RideTickets = row.Cells(2).Value.ToString
+                TotalTickets = TotalTickets + (RideTickets)
+                RideTotal = row.Cells(3).Value.ToString
+                Dim Remarks As String = "Tickets Sold-" & RideName
                 If VoucherValid = 1 Then
-                    Remarks = "Tickets Sold-" & cmbRide.ToString & "-Voucher Discount"
+                    Remarks = "Tickets Sold-" & RideName & "-Voucher Discount"
                 End If
                 DisableAllButtons()
                 SplashFrm.NFCPause = True
 
-                Dim Tickets = 0
-                For t = 1 To CInt(txtTickets)
+                For t = 1 To CInt(RideTickets)
                     TicketNo = t.ToString
 
                     Dim CashSaleInsertQuery As String = "Insert into tbl_LogsGameTicket (dbName, dbRemarks, dbValue, dbPOSID) " _
@@ -168,9 +162,8 @@ Partial Public Class TicketsFrm
                     CashSaleInsertQuery = CashSaleInsertQuery + "insert into tbl_LogsGameTicketTrans (dbDateTime, dbTicketName, dbRFID, dbRemarks, dbTransaction, dbAmount) values(getdate(), @p7, @p4,'Normal Play','1',@p0);select CAST(scope_identity() AS int);"
 
                     Dim LastTicketID As String
-                    LastTicketID = CoreFunctions.ConfirmedQueryExecution_WithReturnValue(CashSaleInsertQuery, lblRideValue.ToString, txtNewBonus.Text, dbexpiry.ToString("yyyyMMdd"), SplashFrm.SystemID.ToString, txtRFIDID.Text, Remarks, SplashFrm.POSID, cmbRide.ToString, Voucher, VoucherRemarks & "-" & "Tickets Sold" & "-" & "1" & "-" & cmbRide.ToString & "-" & txtRFIDID.Text, SplashFrm.UserID, SplashFrm.TillOpen)
+                    LastTicketID = CoreFunctions.ConfirmedQueryExecution_WithReturnValue(CashSaleInsertQuery, RideValue, txtNewBonus.Text, dbexpiry.ToString("yyyyMMdd"), SplashFrm.SystemID, txtRFIDID.Text, Remarks, SplashFrm.POSID, RideName, Voucher, VoucherRemarks & "-" & "Tickets Sold" & "-" & "1" & "-" & RideName & "-" & txtRFIDID.Text, SplashFrm.UserID, SplashFrm.TillOpen)
                     If LastTicketID <> "" Then
-                        Tickets = Tickets + 1
                         TicketsSold = TicketsSold + 1
                         QRTicketNo = TicketNo & "-" & LastTicketID
                         TicketNo = TicketNo & "-" & Int(LastTicketID * Decimal.Divide(SplashFrm.BlanketCoverValue, 100)).ToString
@@ -192,7 +185,7 @@ Partial Public Class TicketsFrm
                 Next
                 If SplashFrm.TicketClubbed = True Then
                     Dim parameters() As String
-                    parameters = {cmbRide.ToString, lblRideValue.ToString, txtTickets.ToString, txtTotal.ToString}
+                    parameters = {RideName, RideValue, RideTickets, RideTotal}
                     ClubbedTicketParameters.Add(parameters)
                 End If
             Next
@@ -219,7 +212,7 @@ Partial Public Class TicketsFrm
             SplashFrm.RFIDBLOCKDATA = ""
             txtRFIDID.Text = ""
             txtSerial.Text = ""
-            txtTickets = "0"
+            RideTickets = "0"
             txtNewBalance.Text = "0"
             txtNewBonus.Text = "0"
             SelectedItem = ""
@@ -253,40 +246,40 @@ Partial Public Class TicketsFrm
         Dim BodyX As Integer = 0
         e.Graphics.DrawString(TextLine, New Font("Arial", 12), System.Drawing.Brushes.Black, 0, BodyX + 10)
         e.Graphics.DrawString("Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm"), New Font("Arial", 10), System.Drawing.Brushes.Black, 0, BodyX + 100)
-        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm") & Environment.NewLine)
+        File.AppendAllText(Application.StartupPath + "\LastPrint.txt", "Date/Time: " & CoreFunctions.CorrectedNow.ToString("yyyy-MM-dd HH:mm") & Environment.NewLine)
 
         Dim DBDayOfYear As Integer = CoreFunctions.CorrectedNow.DayOfYear
-        Dim DBWeeksInYear_ As Integer
+        Dim DBDaysInYear As Integer
         Dim DBWeeksInYear As Integer = 52
         If Date.IsLeapYear(CoreFunctions.CorrectedNow.Year) = True Then
-            DBWeeksInYear_ = 366
+            DBDaysInYear = 366
         Else
-            DBWeeksInYear_ = 365
+            DBDaysInYear = 365
         End If
         Dim DBWeek As Integer
-        DBWeek = DBDayOfYear / DBWeeksInYear_ * DBWeeksInYear
-        e.Graphics.DrawString("Code: " & Format(DBWeek, "#") & CoreFunctions.CorrectedNow.DayOfWeek.ToString("d") & SplashFrm.POSID & "-" & txtTickets.ToString & "-" & TicketNo.ToString, New Font("Arial", 10), System.Drawing.Brushes.Black, 0, BodyX + 115)
-        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Code: " & Format(DBWeek, "#") & CoreFunctions.CorrectedNow.DayOfWeek.ToString("d") & SplashFrm.POSID & "-" & txtTickets.ToString & "-" & TicketNo.ToString & Environment.NewLine)
+        DBWeek = DBDayOfYear / DBDaysInYear * DBWeeksInYear
+        e.Graphics.DrawString("Code: " & Format(DBWeek, "#") & CoreFunctions.CorrectedNow.DayOfWeek.ToString("d") & SplashFrm.POSID & "-" & RideTickets & "-" & TicketNo, New Font("Arial", 10), System.Drawing.Brushes.Black, 0, BodyX + 115)
+        File.AppendAllText(Application.StartupPath + "\LastPrint.txt", "Code: " & Format(DBWeek, "#") & CoreFunctions.CorrectedNow.DayOfWeek.ToString("d") & SplashFrm.POSID & "-" & RideTickets & "-" & TicketNo & Environment.NewLine)
 
         e.Graphics.DrawString("Card Serial# " & txtSerial.Text, New Font("Arial", 10), System.Drawing.Brushes.Black, 0, BodyX + 130)
-        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Card Serial# " & txtSerial.Text & Environment.NewLine)
+        File.AppendAllText(Application.StartupPath + "\LastPrint.txt", "Card Serial# " & txtSerial.Text & Environment.NewLine)
 
-        e.Graphics.DrawString("Ticket: " & cmbRide.ToString, New Font("Arial", 12), System.Drawing.Brushes.Black, 0, BodyX + 145)
-        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Ticket: " & cmbRide.ToString & Environment.NewLine)
+        e.Graphics.DrawString("Ticket: " & RideName, New Font("Arial", 12), System.Drawing.Brushes.Black, 0, BodyX + 145)
+        File.AppendAllText(Application.StartupPath + "\LastPrint.txt", "Ticket: " & RideName & Environment.NewLine)
 
-        e.Graphics.DrawString("Ticket Value: " & lblRideValue.ToString, New Font("Arial", 10), System.Drawing.Brushes.Black, 0, BodyX + 165)
-        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Ticket Value: " & lblRideValue.ToString & Environment.NewLine)
+        e.Graphics.DrawString("Ticket Value: " & RideValue, New Font("Arial", 10), System.Drawing.Brushes.Black, 0, BodyX + 165)
+        File.AppendAllText(Application.StartupPath + "\LastPrint.txt", "Ticket Value: " & RideValue & Environment.NewLine)
 
         If SplashFrm.QRorBar = "True" Then
             e.Graphics.DrawImage(QRBarGenerator("QR", "Lorrolix.PK" & "-" & QRTicketNo.Substring(QRTicketNo.IndexOf("-") + 1, QRTicketNo.Length - QRTicketNo.IndexOf("-") - 1)), 60, BodyX + 180, 100, 100)
         Else
             e.Graphics.DrawImage(QRBarGenerator("BAR", "Lorrolix.PK" & "-" & QRTicketNo.Substring(QRTicketNo.IndexOf("-") + 1, QRTicketNo.Length - QRTicketNo.IndexOf("-") - 1)), 20, BodyX + 180, 200, 100)
         End If
-        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Lorrolix.PK" & "-" & QRTicketNo.Substring(QRTicketNo.IndexOf("-") + 1, QRTicketNo.Length - QRTicketNo.IndexOf("-") - 1) & Environment.NewLine)
+        File.AppendAllText(Application.StartupPath + "\LastPrint.txt", "Lorrolix.PK" & "-" & QRTicketNo.Substring(QRTicketNo.IndexOf("-") + 1, QRTicketNo.Length - QRTicketNo.IndexOf("-") - 1) & Environment.NewLine)
         e.Graphics.DrawString("Card Balance Rs. " & txtNewBalance.Text, New Font("Arial", 10), System.Drawing.Brushes.Black, 0, BodyX + 280)
-        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Card Balance Rs. " & txtNewBalance.Text & Environment.NewLine)
+        File.AppendAllText(Application.StartupPath + "\LastPrint.txt", "Card Balance Rs. " & txtNewBalance.Text & Environment.NewLine)
         e.Graphics.DrawString("Card Bonus# " & txtNewBonus.Text, New Font("Arial", 10), System.Drawing.Brushes.Black, 0, BodyX + 295)
-        File.AppendAllText(Application.StartupPath.ToString + "\LastPrint.txt", "Card Bonus# " & txtNewBonus.Text & Environment.NewLine)
+        File.AppendAllText(Application.StartupPath + "\LastPrint.txt", "Card Bonus# " & txtNewBonus.Text & Environment.NewLine)
         srIn = New StreamReader(Application.StartupPath & "\PrintFooter.txt")
         TextLine = srIn.ReadToEnd()
         srIn.Close()

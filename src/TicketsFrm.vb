@@ -76,7 +76,7 @@ Partial Public Class TicketsFrm
         For s = 1 To TotalItemsinView
             Dim itemControls() As Control = Controls.Find("Item" & s.ToString("D2"), True)
             If itemControls.Length > 0 Then
-                DirectCast(itemControls(0), Panel).Visible = False
+                itemControls(0).Visible = False
             End If
         Next
         DisableCardButtons()
@@ -191,7 +191,7 @@ Partial Public Class TicketsFrm
             For s = TotalProjects + 1 To TotalItemsinView
                 Dim itemControls() As Control = Controls.Find("Item" & s.ToString("D2"), True)
                 If itemControls.Length > 0 Then
-                    DirectCast(itemControls(0), Panel).Visible = False
+                    itemControls(0).Visible = False
                 End If
             Next
         Else
@@ -202,7 +202,7 @@ Partial Public Class TicketsFrm
 
     End Sub
 
-    Private Sub TjcmetsFrm_Closed(sender As Object, e As EventArgs) Handles Me.FormClosed
+    Private Sub TicketsFrm_Closed(sender As Object, e As EventArgs) Handles Me.FormClosed
         BGWRunning = 0
     End Sub
 
