@@ -1,6 +1,6 @@
-' The rules that the jobs rest on, through CoreFunctions against the SQL Server stand-in.
+' The rules that the screens rest on, through CoreFunctions against the SQL Server stand-in.
 Public Class CoreFunctionsTests
-    Inherits Job
+    Inherits DatabaseTest
 
     Public Sub New()
         SplashFrm.POSID = Value("select dbID from tbl_POS")

@@ -65,7 +65,7 @@ End Class
 ''' <summary>
 ''' Each test runs on its own fresh database.
 ''' </summary>
-Public MustInherit Class Job
+Public MustInherit Class DatabaseTest
     Implements IDisposable
     Private ReadOnly Db As New Database
 

@@ -1,6 +1,6 @@
-' The ticket screen's jobs, through TicketsFrm as the main screen opens it, with printing to the PDF printer.
+' The ticket screen, through TicketsFrm as the main screen opens it, with printing to the PDF printer.
 Public Class TicketsTests
-    Inherits Job
+    Inherits DatabaseTest
 
     Private ReadOnly Tickets As TicketsFrm = OpenTickets()
 

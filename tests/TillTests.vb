@@ -1,6 +1,6 @@
-' The start and the till jobs: open, lock and unlock, close, and the closing statement.
+' Starting the program and the till: open, lock and unlock, close, and the closing statement.
 Public Class TillTests
-    Inherits Job
+    Inherits DatabaseTest
 
     <Fact>
     Public Sub StartLoadsThisPOSAndShowsTillOpen()
