@@ -40,15 +40,15 @@ Public Class BarcodeSettings
 End Class
 
 Public Class BarCodeGenerator
-    Private ReadOnly S As BarcodeSettings
+    Private ReadOnly Setting As BarcodeSettings
 
     Public Sub New(settings As BarcodeSettings)
-        S = settings
+        Setting = settings
     End Sub
 
     Public Function GenerateImage() As Image
         Dim w As New ZXing.BarcodeWriter()
-        If S.Type = BarCodeType.QRCode Then
+        If Setting.Type = BarCodeType.QRCode Then
             w.Format = ZXing.BarcodeFormat.QR_CODE
             ' H is the only level GamePOS asks for.
             w.Options = New ZXing.QrCode.QrCodeEncodingOptions() With {.ErrorCorrection = ZXing.QrCode.Internal.ErrorCorrectionLevel.H}
@@ -56,18 +56,18 @@ Public Class BarCodeGenerator
             w.Format = ZXing.BarcodeFormat.CODE_128
         End If
         w.Options.Margin = 0
-        w.Options.PureBarcode = Not S.ShowText
+        w.Options.PureBarcode = Not Setting.ShowText
         ' The module count at one pixel each gives the size for X pixels a module.
-        Dim m = w.Encode(S.Data)
-        Dim px As Integer = Math.Max(1, CInt(S.X))
+        Dim m = w.Encode(Setting.Data)
+        Dim px As Integer = Math.Max(1, CInt(Setting.X))
         w.Options.Width = m.Width * px
-        w.Options.Height = If(S.Type = BarCodeType.QRCode, m.Height * px, Math.Max(1, CInt(S.BarHeight)))
-        Dim code As Bitmap = w.Write(S.Data)
+        w.Options.Height = If(Setting.Type = BarCodeType.QRCode, m.Height * px, Math.Max(1, CInt(Setting.BarHeight)))
+        Dim code As Bitmap = w.Write(Setting.Data)
 
         ' The evaluation line goes in a band below the code, clear of it.
         Const Band As Integer = 12
-        Dim l As Integer = CInt(S.LeftMargin), t As Integer = CInt(S.TopMargin)
-        Dim img As New Bitmap(l + code.Width + CInt(S.RightMargin), t + code.Height + CInt(S.BottomMargin) + Band)
+        Dim l As Integer = CInt(Setting.LeftMargin), t As Integer = CInt(Setting.TopMargin)
+        Dim img As New Bitmap(l + code.Width + CInt(Setting.RightMargin), t + code.Height + CInt(Setting.BottomMargin) + Band)
         Using g = Graphics.FromImage(img), f As New Font(FontFamily.GenericSansSerif, 8, GraphicsUnit.Pixel)
             g.Clear(Color.White)
             g.DrawImage(code, l, t, code.Width, code.Height)

@@ -49,8 +49,8 @@ End Module
 ' One client connection with its own SQLite connection.
 Class Client
     Public Db As SqliteConnection
-    Dim Sock As NetworkStream, O As New MemoryStream, LastDone As Integer = -1
-    Dim Buf() As Byte, P, T As Integer, Auth, InTx As Boolean, TxId As Long
+    Dim Sock As NetworkStream, Reply As New MemoryStream, LastDone As Integer = -1
+    Dim Buf() As Byte, Pos, PacketType As Integer, Auth, InTx As Boolean, TxId As Long
 
     Sub New(tc As TcpClient)
         If tc IsNot Nothing Then Sock = tc.GetStream()
@@ -73,22 +73,22 @@ Class Client
             Open()
             While Recv()
                 Try
-                    Select Case T
+                    Select Case PacketType
                         Case &H12 ' PRELOGIN: VERSION, ENCRYPTION = not supported
                             Put(0, 0, 11, 0, 6, 1, 0, 17, 0, 1, &HFF, 15, 0, 7, &HD0, 0, 0, 2)
                         Case &H10
                             If Not Login() Then Send() : Exit While
                         Case Else
                             If Not Auth Then Exit While
-                            P = BitConverter.ToInt32(Buf, 0) ' skip ALL_HEADERS
-                            If T = 1 Then
-                                Run(Encoding.Unicode.GetString(Buf, P, Buf.Length - P), Nothing)
-                            ElseIf T = 3 Then
+                            Pos = BitConverter.ToInt32(Buf, 0) ' skip ALL_HEADERS
+                            If PacketType = 1 Then
+                                Run(Encoding.Unicode.GetString(Buf, Pos, Buf.Length - Pos), Nothing)
+                            ElseIf PacketType = 3 Then
                                 Rpc()
-                            ElseIf T = &HE Then
-                                Tm()
+                            ElseIf PacketType = &HE Then
+                                TransactionManager()
                             Else
-                                Throw New Exception("Unsupported request type " & T)
+                                Throw New Exception("Unsupported request type " & PacketType)
                             End If
                     End Select
                 Catch ex As Exception
@@ -108,13 +108,13 @@ Class Client
         Dim ms As New MemoryStream, h(7) As Byte
         Do
             If Not Fill(h) Then Return False
-            T = h(0)
+            PacketType = h(0)
             If (h(1) And 8) <> 0 AndAlso ms.Length = 0 AndAlso InTx Then InTx = False : Exec("ROLLBACK")
             Dim d(CInt(h(2)) * 256 + h(3) - 9) As Byte
             If Not Fill(d) Then Return False
             ms.Write(d, 0, d.Length)
         Loop Until (h(1) And 1) <> 0
-        Buf = ms.ToArray() : P = 0
+        Buf = ms.ToArray() : Pos = 0
         Return True
     End Function
 
@@ -129,19 +129,19 @@ Class Client
     End Function
 
     Sub Send()
-        Dim n = CInt(O.Length), at = 0, id = 1
+        Dim n = CInt(Reply.Length), at = 0, id = 1
         Do
             Dim k = Math.Min(n - at, 4088), pk(k + 7) As Byte
             pk(0) = 4 : pk(1) = If(at + k >= n, 1, 0) : pk(2) = (k + 8) >> 8 : pk(3) = (k + 8) And 255 : pk(6) = id And 255
-            Array.Copy(O.GetBuffer(), at, pk, 8, k)
+            Array.Copy(Reply.GetBuffer(), at, pk, 8, k)
             Sock.Write(pk, 0, pk.Length)
             at += k : id += 1
         Loop While at < n
-        O.SetLength(0) : LastDone = -1
+        Reply.SetLength(0) : LastDone = -1
     End Sub
 
     Sub Put(ParamArray b() As Byte)
-        O.Write(b, 0, b.Length)
+        Reply.Write(b, 0, b.Length)
     End Sub
     Sub Put16(v As Integer)
         Put(v And 255, (v >> 8) And 255)
@@ -159,8 +159,8 @@ Class Client
     End Sub
 
     Sub Done(status As Integer, cmd As Integer, count As Long)
-        If LastDone >= 0 Then O.GetBuffer()(LastDone + 1) = O.GetBuffer()(LastDone + 1) Or 1 ' DONE_MORE on the earlier one
-        LastDone = CInt(O.Length)
+        If LastDone >= 0 Then Reply.GetBuffer()(LastDone + 1) = Reply.GetBuffer()(LastDone + 1) Or 1 ' DONE_MORE on the earlier one
+        LastDone = CInt(Reply.Length)
         Put(&HFD) : Put16(status) : Put16(cmd) : Put64(count)
     End Sub
 
@@ -197,8 +197,8 @@ Class Client
     End Function
 
     ' Transaction manager request: begin 5, commit 7, rollback 8.
-    Sub Tm()
-        Dim rq = BitConverter.ToUInt16(Buf, P)
+    Sub TransactionManager()
+        Dim rq = BitConverter.ToUInt16(Buf, Pos)
         If rq = 5 Then
             Exec("BEGIN") : InTx = True : TxId += 1
             Put(&HE3) : Put16(11) : Put(8, 8) : Put64(TxId) : Put(0)
@@ -213,12 +213,12 @@ Class Client
     ' RPC sp_executesql: statement, declarations, then named parameters.
     Sub Rpc()
         Dim n = U16()
-        If n = &HFFFF Then P += 2 Else P += 2 * n
-        P += 2
+        If n = &HFFFF Then Pos += 2 Else Pos += 2 * n
+        Pos += 2
         Dim sql As String = Nothing, ps As New List(Of KeyValuePair(Of String, Object)), i = 0
-        While P < Buf.Length
-            P += 1
-            Dim name = Str(2 * Buf(P - 1)) : P += 1
+        While Pos < Buf.Length
+            Pos += 1
+            Dim name = Str(2 * Buf(Pos - 1)) : Pos += 1
             Dim v = Value()
             If i = 0 Then
                 sql = v
@@ -231,33 +231,33 @@ Class Client
     End Sub
 
     Function U16() As Integer
-        P += 2 : Return BitConverter.ToUInt16(Buf, P - 2)
+        Pos += 2 : Return BitConverter.ToUInt16(Buf, Pos - 2)
     End Function
     Function I32() As Integer
-        P += 4 : Return BitConverter.ToInt32(Buf, P - 4)
+        Pos += 4 : Return BitConverter.ToInt32(Buf, Pos - 4)
     End Function
     Function Str(n As Integer) As String
-        P += n : Return Encoding.Unicode.GetString(Buf, P - n, n)
+        Pos += n : Return Encoding.Unicode.GetString(Buf, Pos - n, n)
     End Function
 
     ' One parameter value: TYPE_INFO then data; NULL as DBNull, datetime as text, decimal as double.
     Function Value() As Object
-        Dim t = Buf(P) : P += 1
+        Dim t = Buf(Pos) : Pos += 1
         If t = &HE7 OrElse t = &H63 Then
             Dim max = If(t = &H63, I32(), U16())
-            P += 5
+            Pos += 5
             If t = &H63 Then
                 Dim l = I32()
                 If l = -1 Then Return DBNull.Value
                 Return Str(l)
             ElseIf max = &HFFFF Then ' PLP
-                If BitConverter.ToInt64(Buf, P) = -1 Then P += 8 : Return DBNull.Value
-                P += 8
+                If BitConverter.ToInt64(Buf, Pos) = -1 Then Pos += 8 : Return DBNull.Value
+                Pos += 8
                 Dim ms As New MemoryStream
                 Do
                     Dim l = I32()
                     If l = 0 Then Exit Do
-                    ms.Write(Buf, P, l) : P += l
+                    ms.Write(Buf, Pos, l) : Pos += l
                 Loop
                 Return Encoding.Unicode.GetString(ms.ToArray())
             Else
@@ -266,29 +266,29 @@ Class Client
                 Return Str(l)
             End If
         End If
-        P += 1
+        Pos += 1
         Dim sc = 0
-        If t = &H6C OrElse t = &H6A Then sc = Buf(P + 1) : P += 2
-        Dim n = Buf(P), v As Object = DBNull.Value
-        P += 1
+        If t = &H6C OrElse t = &H6A Then sc = Buf(Pos + 1) : Pos += 2
+        Dim n = Buf(Pos), v As Object = DBNull.Value
+        Pos += 1
         If n = 0 Then Return v
         Select Case t
             Case &H26
-                v = If(n = 8, BitConverter.ToInt64(Buf, P), If(n = 4, BitConverter.ToInt32(Buf, P), If(n = 2, BitConverter.ToInt16(Buf, P), Buf(P))))
+                v = If(n = 8, BitConverter.ToInt64(Buf, Pos), If(n = 4, BitConverter.ToInt32(Buf, Pos), If(n = 2, BitConverter.ToInt16(Buf, Pos), Buf(Pos))))
             Case &H6D
-                v = If(n = 8, BitConverter.ToDouble(Buf, P), BitConverter.ToSingle(Buf, P))
+                v = If(n = 8, BitConverter.ToDouble(Buf, Pos), BitConverter.ToSingle(Buf, Pos))
             Case &H68
-                v = If(Buf(P) <> 0, 1, 0)
+                v = If(Buf(Pos) <> 0, 1, 0)
             Case &H6F
-                v = New DateTime(1900, 1, 1).AddDays(BitConverter.ToInt32(Buf, P)).AddTicks(CLng(BitConverter.ToUInt32(Buf, P + 4) * 100000.0 / 3)).ToString("yyyy-MM-dd HH:mm:ss.fff")
+                v = New DateTime(1900, 1, 1).AddDays(BitConverter.ToInt32(Buf, Pos)).AddTicks(CLng(BitConverter.ToUInt32(Buf, Pos + 4) * 100000.0 / 3)).ToString("yyyy-MM-dd HH:mm:ss.fff")
             Case &H6C, &H6A
                 Dim m(11) As Byte
-                Array.Copy(Buf, P + 1, m, 0, Math.Min(n - 1, 12))
-                v = CDbl(New Decimal(BitConverter.ToInt32(m, 0), BitConverter.ToInt32(m, 4), BitConverter.ToInt32(m, 8), Buf(P) = 0, sc))
+                Array.Copy(Buf, Pos + 1, m, 0, Math.Min(n - 1, 12))
+                v = CDbl(New Decimal(BitConverter.ToInt32(m, 0), BitConverter.ToInt32(m, 4), BitConverter.ToInt32(m, 8), Buf(Pos) = 0, sc))
             Case Else
                 Throw New Exception("Unsupported parameter type " & t)
         End Select
-        P += n
+        Pos += n
         Return v
     End Function
 
