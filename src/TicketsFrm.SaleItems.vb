@@ -448,11 +448,11 @@ Partial Public Class TicketsFrm
     Private Sub ShowAddCustomersPanel()
         ' Only one registration form is hosted. The loop stops at the first one found, and any
         ' other form closed before that stays closed.
-        For Each FormKrypton As Form In Panel1.Controls.OfType(Of Form)().ToList()
-            If FormKrypton.Name = "CustomersADDFrm" Then
+        For Each HostedForm As Form In Panel1.Controls.OfType(Of Form)().ToList()
+            If HostedForm.Name = "CustomersADDFrm" Then
                 Exit Sub
             Else
-                FormKrypton.Close()
+                HostedForm.Close()
             End If
         Next
 

@@ -244,14 +244,14 @@ Partial Public Class TicketsFrm
         SelectedItemPrice = "0"
         SelectedItemCount = 0
 
-        ' Setting the text runs txtRFID_TextChanged, which looks the card up.
+        ' Setting the text runs txtRFIDID_TextChanged, which looks the card up.
         txtRFIDID.Text = RFIDScanned
         ' The shared ID is cleared once copied. RFIDScanned still holds it, which is what blocks
         ' repeat reports.
         SplashFrm.RFIDID = ""
     End Sub
 
-    Private Sub txtRFID_TextChanged(sender As Object, e As EventArgs) Handles txtRFIDID.TextChanged
+    Private Sub txtRFIDID_TextChanged(sender As Object, e As EventArgs) Handles txtRFIDID.TextChanged
         If txtRFIDID.TextLength > 4 Then
             TOTALAMOUNT = 0
             Dim IsInitData As String = 0
